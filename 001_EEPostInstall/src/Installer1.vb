@@ -28,14 +28,14 @@ Public Class Installer1
 
         'set access perms on registry location for license key
         Try
-            argument = " -on " & """" & "HKLM\Software\One Vision Applications" & """" & " -ot reg -actn ace -ace ""n:Everyone;p:change"""
+            argument = " -on " & """" & "HKLM\Software\CaldeRa Applications" & """" & " -ot reg -actn ace -ace ""n:Everyone;p:change"""
             System.Diagnostics.Process.Start("SetACL.exe", argument)
         Catch ex As Exception
             MsgBox("The following error ocurred during post-install actions!  Please report this error to support." & vbNewLine & vbNewLine & "Set ACL process on system registry failed!" & vbNewLine & vbNewLine & ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
         'move lingering files to the correct location
-        Dim srcDir As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData).ToString & "\One Vision Apps\" & "DalvoRia"
+        Dim srcDir As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData).ToString & "\CaldeRa Apps\" & "DalvoRia"
 
         'move db files
         If System.IO.File.Exists(srcDir & "\Database\" & "epos-db.mdb") Then
@@ -48,7 +48,7 @@ Public Class Installer1
                     System.IO.File.Copy(srcDir & "\Database\" & "settings.mdb", dir & "\Database\" & "settings.mdb", False)
                 End If
 
-                Dim delDir As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData).ToString & "\One Vision Apps"
+                Dim delDir As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData).ToString & "\CaldeRa Apps"
                 If IO.Directory.Exists(delDir) Then IO.Directory.Delete(delDir, True)
             Catch ex As Exception
                 MsgBox("The following error ocurred during post-install actions!  Please report this error to support." & vbNewLine & vbNewLine & "File transfer operations failed!" & vbNewLine & vbNewLine & ex.Message, MsgBoxStyle.Exclamation)
@@ -58,19 +58,19 @@ Public Class Installer1
 
         'clean up residual registry location for license key
         Try
-            Dim regHKCU As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("SOFTWARE\One Vision\DalvoRia", False)
+            Dim regHKCU As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("SOFTWARE\CaldeRa\DalvoRia", False)
 
             If Not IsNothing(regHKCU) Then
                 'copy existing key value to registry location for all users
                 If Not IsNothing(regHKCU.GetValue("key")) Then
-                    Dim regHKLM As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\One Vision Applications\DalvoRia", True)
+                    Dim regHKLM As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\CaldeRa Applications\DalvoRia", True)
                     regHKLM.SetValue("key", regHKCU.GetValue("key"))
                     regHKLM.Close()
                     regHKCU.Close()
                 End If
 
-                Microsoft.Win32.Registry.CurrentUser.DeleteSubKey("Software\One Vision\DalvoRia", False)
-                Microsoft.Win32.Registry.CurrentUser.DeleteSubKey("Software\One Vision", False)
+                Microsoft.Win32.Registry.CurrentUser.DeleteSubKey("Software\CaldeRa\DalvoRia", False)
+                Microsoft.Win32.Registry.CurrentUser.DeleteSubKey("Software\CaldeRa", False)
             End If
         Catch ex As Exception
             MsgBox("The following error ocurred during post-install actions!  Please report this error to support." & vbNewLine & vbNewLine & "System registry key processing failed!" & vbNewLine & vbNewLine & ex.Message, MsgBoxStyle.Exclamation)

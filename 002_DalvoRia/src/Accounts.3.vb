@@ -182,6 +182,7 @@ Partial Public Class accounts
                 If Me.Owner.Name = "MultiTender" Then
                     MultiTender.txt_acc_id.Text = txt_acc_no.Text
                     Me.Dispose()
+                    Exit Sub
                 End If
 
             End If

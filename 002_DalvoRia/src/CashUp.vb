@@ -470,7 +470,7 @@ Public Class CashUp
         ' Try.
         Dim ReceiptFile As New IO.StreamWriter(terminal_screen.path & "\Working\cashup_receipt.txt")
 
-        If IsNothing(terminal_screen.selected_user) Then UserDisplayName = "None" Else UserDisplayName = terminal_screen.selected_user.Item(0)("user_display_name")
+        If IsNothing(terminal_screen.selected_user) Then UserDisplayName = "None" Else UserDisplayName = terminal_screen.selected_user(0)("user_display_name")
 
         Dim col1, col2, col3 As Integer
         ' "Cash" is 4 characters, and WhiteSpace(3) adds 4 spaces, so the expected value starts at

@@ -167,6 +167,11 @@ Partial Public Class accounts
         If Not bypass_statement_prompt Then
             ' Cancel returns an empty string, which fails IsNumeric, so nothing prints.
             statement_days = InputBox("Please enter the number of days you wish to report for...", "Statement Period", 30)
+            ' The pages print the period the prompt holds, so the day count sets it.
+            If IsNumeric(statement_days) Then statement_days_prompt.SetDays(statement_days)
+        Else
+            ' The period was already chosen in the prompt before the preview.
+            statement_days = 0
         End If
         ' Cleared on every click so the bypass lasts for one print only.
         bypass_statement_prompt = False

@@ -67,7 +67,7 @@ Partial Public Class accounts
     ''' </summary>
     Dim business_sort_string As String = "ORDER BY ABS(customer_acc_number) ASC"
     Dim individual_sort_string As String = "ORDER BY ABS(customer_acc_number) ASC"
-    Dim SelectedTransaction As DataRow
+    Friend SelectedTransaction As DataRow
     ''' <summary>
     ''' Also created once per form, so its rows and columns build up between uses unless cleared.
     ''' </summary>

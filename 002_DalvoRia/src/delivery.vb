@@ -261,8 +261,8 @@ Public Class delivery
             'DISABLE CHR13 PASS THROUGH
             e.Handled = True
 
-            'PROCESS QUANTITY UPDATE
-            update_quantity()
+            'PROCESS QUANTITY UPDATE (selected_stock is Nothing until the first search)
+            If IsNothing(selected_stock) = False Then update_quantity()
 
         End If
 

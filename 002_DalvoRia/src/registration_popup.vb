@@ -88,7 +88,7 @@ Public Class registration_popup
         ' both ends.
         If Len(txt_key.Text) = 97 And IsNumeric(txt_key.Text) = True Then
             Dim objReadReg As Microsoft.Win32.RegistryKey
-            objReadReg = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\MiraTia\DalvoRia", True)
+            objReadReg = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\CaldeRa Applications\DalvoRia", True)
             objReadReg.SetValue("key", txt_key.Text)
             objReadReg.Close()
             ' End stops the process right after this message, so the new key is read on the next

@@ -187,6 +187,7 @@ Partial Public Class reports
         check_supplier_code.Checked = My.Settings.reports_supplier_code
 
         check_reorder_only.Checked = My.Settings.reports_required_only
+        check_show_warehouse.Checked = My.Settings.reports_stock_show_warehouse
 
         check_customer_name.Checked = My.Settings.reports_sales_show_customer
         check_user_name.Checked = My.Settings.reports_sales_show_username
@@ -240,12 +241,12 @@ Partial Public Class reports
         ' The designer must give cb_terminal at least one item.
         cb_terminal.SelectedIndex = 0
 
-        ' Margins are in hundredths of an inch. Int floors before conversion, so 12.5 becomes 12
-        ' and not the 12 or 13 that Convert.ToInt32 rounding alone would pick.
-        PrintDocument.DefaultPageSettings.Margins.Left = Convert.ToInt32(Int(My.Settings.reports_margin_left))
-        PrintDocument.DefaultPageSettings.Margins.Right = Convert.ToInt32(Int(My.Settings.reports_margin_right))
-        PrintDocument.DefaultPageSettings.Margins.Top = Convert.ToInt32(Int(My.Settings.reports_margin_top))
-        PrintDocument.DefaultPageSettings.Margins.Bottom = Convert.ToInt32(Int(My.Settings.reports_margin_bottom))
+        ' The saved margins are the page setup dialog's values, scaled by 2.5463 as page setup
+        ' does, since PrintPage divides by 2.54. Int floors before conversion.
+        PrintDocument.DefaultPageSettings.Margins.Left = Convert.ToInt32(Int(My.Settings.reports_margin_left * 2.5463))
+        PrintDocument.DefaultPageSettings.Margins.Right = Convert.ToInt32(Int(My.Settings.reports_margin_right * 2.5463))
+        PrintDocument.DefaultPageSettings.Margins.Top = Convert.ToInt32(Int(My.Settings.reports_margin_top * 2.5463))
+        PrintDocument.DefaultPageSettings.Margins.Bottom = Convert.ToInt32(Int(My.Settings.reports_margin_bottom * 2.5463))
 
         terminal_screen.btn_reports.Text = "Reports"
         Cursor.Current = Cursors.Default

@@ -649,6 +649,7 @@ Partial Public Class reports
         ' Cash movements come from the settings connection, not the main one.
         sql = "SELECT * FROM terminal_float WHERE movement_time BETWEEN #" & start_time & "# AND #" & finish_time & "#"
         da_float = New OleDbDataAdapter(sql, con_settings)
+        If ds.Tables.Contains("cash_movements") Then ds.Tables("cash_movements").Rows.Clear()
         da_float.Fill(ds, "cash_movements")
 
         For Each move As DataRow In ds.Tables("cash_movements").Rows

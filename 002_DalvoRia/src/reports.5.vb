@@ -11,6 +11,8 @@ Partial Public Class reports
         btn_print.Enabled = False
         btn_preview.Enabled = False
         btn_show_detail.Enabled = False
+        btn_export.Enabled = False
+        HiddenColumns.Clear()
     End Sub
 
     ''' <summary>
@@ -75,6 +77,7 @@ Partial Public Class reports
         If TabControl1.SelectedIndex = 2 Then e.Graphics.DrawString("Sales Statistics For Period " & stats_from.Value & " to " & stats_to.Value & " (" & cb_report_type.Text & ") - Page " & page_count, sf, Brushes.Black, leftMargin, 150 + topmargin)
         If TabControl1.SelectedIndex = 3 Then e.Graphics.DrawString("Full Stock Listing " & Now.Date & " - Page " & page_count, sf, Brushes.Black, leftMargin, 150 + topmargin)
         If TabControl1.SelectedIndex = 4 Then e.Graphics.DrawString("Customer Balance Report For " & Now.Date & " - Page " & page_count, sf, Brushes.Black, leftMargin, 150 + topmargin)
+        If TabControl1.SelectedIndex = 5 Then e.Graphics.DrawString("Department Sales For Period " & dept_from.Value & " to " & dept_to.Value & " - Page " & page_count, sf, Brushes.Black, leftMargin, 150 + topmargin)
 
         Dim start2 As New Point(0 + leftMargin, 180 + topmargin)
         sf = New Font("Arial", 8 * pscale, FontStyle.Bold, GraphicsUnit.Point)
@@ -241,8 +244,10 @@ Partial Public Class reports
     Private Sub ListView1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListView1.SelectedIndexChanged
         If ListView1.SelectedItems.Count > 0 Then
             ' The last item is the totals row, so detail is only offered for the rows above it.
-            If ListView1.SelectedIndices(0) < ListView1.Items.Count - 1 Then
+            ' Only till report rows carry their transaction_id in Tag.
+            If ListView1.SelectedIndices(0) < ListView1.Items.Count - 1 And Not IsNothing(ListView1.SelectedItems(0).Tag) Then
                 btn_show_detail.Enabled = True
+                SelectedTransaction = ds.Tables("transactions").Select("transaction_id = " & ListView1.SelectedItems(0).Tag)(0)
             Else
                 btn_show_detail.Enabled = False
             End If

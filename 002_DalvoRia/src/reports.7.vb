@@ -3,9 +3,6 @@ Imports System.Data.OleDb
 Partial Public Class reports
     Inherits System.Windows.Forms.Form
 
-    'release mouse button click event
-    Declare Sub mouse_event Lib "user32" (ByVal dwFlags As Long, ByVal dx As Long, ByVal dy As Long, ByVal cButtons As Long, ByVal dwExtraInfo As Long)
-
     Private Sub btn_account_balance_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_account_balance.Click
         Dim customer_balances As Dictionary(Of Integer, Single)
         Dim total_balance As Single

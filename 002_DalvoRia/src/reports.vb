@@ -73,7 +73,7 @@ Partial Public Class reports
     Dim ItemData As New DataTable
 
     'TILL ANALYSIS
-    Dim SelectedTransaction As DataRow
+    Friend SelectedTransaction As DataRow
     ''' <summary>
     ''' SortedDictionary enumerates in ascending key order, so anything drawn from it comes out
     ''' lowest key first. Add with a key that is already present throws ArgumentException.

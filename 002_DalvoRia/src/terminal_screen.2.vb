@@ -38,7 +38,7 @@ Partial Public Class terminal_screen
         'Gets system path from registry
         Try
             Dim regkey As Microsoft.Win32.RegistryKey
-            regkey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\MiraTia\DalvoRia", False)
+            regkey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\CaldeRa Applications\DalvoRia", False)
             ' Drops the last character of the stored path, normally a trailing backslash, because
             ' every later path appends "\...". Example: "C:\EPOS\" becomes "C:\EPOS". A missing
             ' key or value throws here and ends the program in the Catch.
@@ -49,7 +49,7 @@ Partial Public Class terminal_screen
                 regkey.Close()
                 ' The key was opened read-only above, so it is reopened writable before SetValue.
                 ' The version is written only when no value exists yet.
-                regkey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\MiraTia\DalvoRia", True)
+                regkey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\CaldeRa Applications\DalvoRia", True)
                 regkey.SetValue("epos_version", version)
             End If
             regkey.Close()

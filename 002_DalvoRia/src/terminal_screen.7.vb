@@ -41,7 +41,7 @@ Partial Public Class terminal_screen
         End If
         Try
             Dim LMKey As Microsoft.Win32.RegistryKey
-            LMKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\MiraTia\DalvoRia", True)
+            LMKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\CaldeRa Applications\DalvoRia", True)
             'check key data length & check only numbers
             If IsNumeric(AutoLicDataTable.Rows(0)("new_licence_key")) = True Then
                 If AutoLicDataTable.Rows(0)("new_licence_key").ToString().Length = 97 Then

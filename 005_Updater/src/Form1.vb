@@ -421,7 +421,7 @@ Public Class Form1
 
                     Try
                         Dim strPath As String
-                        strPath = System.Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData).ToString() & "\One Vision Apps"
+                        strPath = System.Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData).ToString() & "\CaldeRa Apps"
                         If Directory.Exists(strPath) Then Directory.Delete(strPath, True)
                     Catch ex As Exception
                     End Try
@@ -434,36 +434,36 @@ Public Class Form1
                     'Move legacy registry key (HKCU) entries to the new system supported area (HKLM) makes repeated activations impossible for new users, nevertheless patched utility will support those users with existing settings made under the previous version.
 
                     'clean the older key line (adjust permissions first) then remove the older registry key.
-                    If IsNothing(Registry.LocalMachine.OpenSubKey("SOFTWARE\One Vision Applications")) Then 'HKEY_LOCAL_MACHINE\SOFTWARE\One Vision Applications (test for main node)
+                    If IsNothing(Registry.LocalMachine.OpenSubKey("SOFTWARE\CaldeRa Applications")) Then 'HKEY_LOCAL_MACHINE\SOFTWARE\CaldeRa Applications (test for main node)
 
                         'Create key root for tree under hkey_local_machine if it does not exist.
-                        Registry.LocalMachine.CreateSubKey("SOFTWARE\One Vision Applications")
+                        Registry.LocalMachine.CreateSubKey("SOFTWARE\CaldeRa Applications")
 
                         'Create main sub-key under the new root
-                        Registry.LocalMachine.CreateSubKey("SOFTWARE\One Vision Applications\DalvoRia")
+                        Registry.LocalMachine.CreateSubKey("SOFTWARE\CaldeRa Applications\DalvoRia")
 
                         'Prepare key for epos_version data. This will not carry over existing activation values from previous versions but will let the software locate existing databases in the new 1.2.0.6 format (or greater).
-                        Dim new_key As Microsoft.Win32.RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\One Vision Applications\DalvoRia", True)
+                        Dim new_key As Microsoft.Win32.RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\CaldeRa Applications\DalvoRia", True)
                         new_key.SetValue("path", start_form.prog_path & "\")
                         new_key.SetValue("epos_version", "")
                         new_key.SetValue("key", "")
                     End If
 
-                    'Change access permissions to allow HKEY_LOCAL_MACHINE\SOFTWARE\One Vision Applications key and subkeys modification.
-                    Parameters = " -on " & Chr(34) & "HKLM\Software\One Vision Applications" & Chr(34) & " -ot reg -actn ace -ace " & Chr(34) & "n:Everyone;p:change" & Chr(34)
+                    'Change access permissions to allow HKEY_LOCAL_MACHINE\SOFTWARE\CaldeRa Applications key and subkeys modification.
+                    Parameters = " -on " & Chr(34) & "HKLM\Software\CaldeRa Applications" & Chr(34) & " -ot reg -actn ace -ace " & Chr(34) & "n:Everyone;p:change" & Chr(34)
                     Process.Start("SetACL.exe", Parameters)
 
-                    If Not IsNothing(Registry.CurrentUser.OpenSubKey("SOFTWARE\One Vision")) Then 'HKEY_CURRENT_USER\SOFTWARE\One Vision\DalvoRia (test for any previous settings)
+                    If Not IsNothing(Registry.CurrentUser.OpenSubKey("SOFTWARE\CaldeRa")) Then 'HKEY_CURRENT_USER\SOFTWARE\CaldeRa\DalvoRia (test for any previous settings)
 
 
                         'copy the registration key information from the old CU sub-keys to the new LM keys (That were created earlier)
-                        Dim new_key As Microsoft.Win32.RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\One Vision Applications\DalvoRia", True)
-                        Dim old_key As Microsoft.Win32.RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\One Vision\DalvoRia")
+                        Dim new_key As Microsoft.Win32.RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\CaldeRa Applications\DalvoRia", True)
+                        Dim old_key As Microsoft.Win32.RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\CaldeRa\DalvoRia")
                         new_key.SetValue("key", old_key.GetValue("key"))
 
                         'Remove the legacy key and sub-key information from the Current User hive and leave the newly seeded sub-key in the LM area to allow this version to search for settings after program execution.
-                        Registry.CurrentUser.DeleteSubKey("Software\One Vision\DalvoRia", False)
-                        Registry.CurrentUser.DeleteSubKey("Software\One Vision", False)
+                        Registry.CurrentUser.DeleteSubKey("Software\CaldeRa\DalvoRia", False)
+                        Registry.CurrentUser.DeleteSubKey("Software\CaldeRa", False)
 
                     End If
 

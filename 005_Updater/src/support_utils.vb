@@ -23,8 +23,8 @@ Public Class support_utils
     'Login/Tunnel to Server
     Dim SSHSession As Tamir.SharpSsh.jsch.Session
     Dim SSHUsername As String = "UPDATES_SSH"
-    Dim SSHPassword As String = "<SSH_PASSWORD>"
-    Dim SSHServerURL As String = "vendor-server.example"
+    Dim SSHPassword As String = "SSH_PASSWORD_PLACEHOLDER"
+    Dim SSHServerURL As String = "ssh.updates-vendor.example"
 
 #End Region
 
@@ -173,14 +173,14 @@ Public Class support_utils
 
             Select Case My.Resources.ResellerID
                 Case 1377
-                    con_updates.ConnectionString = "DRIVER={MySQL ODBC 3.51 Driver}; SERVER=localhost; DATABASE=updates_1377; UID=updates_user; PASSWORD=<DB_PASSWORD>; OPTION=3; PORT=18001"
+                    con_updates.ConnectionString = "DRIVER={MySQL ODBC 3.51 Driver}; SERVER=localhost; DATABASE=updates_1377; UID=updates_user; PASSWORD=DB_PASSWORD_PLACEHOLDER; OPTION=3; PORT=18001"
                 Case 2786
-                    con_updates.ConnectionString = "DRIVER={MySQL ODBC 3.51 Driver}; SERVER=localhost; DATABASE=updates_2786; UID=updates_user; PASSWORD=<DB_PASSWORD>; OPTION=3; PORT=18001"
+                    con_updates.ConnectionString = "DRIVER={MySQL ODBC 3.51 Driver}; SERVER=localhost; DATABASE=updates_2786; UID=updates_user; PASSWORD=DB_PASSWORD_PLACEHOLDER; OPTION=3; PORT=18001"
                 Case 6714
-                    con_updates.ConnectionString = "DRIVER={MySQL ODBC 3.51 Driver}; SERVER=localhost; DATABASE=updates_6714; UID=updates_user; PASSWORD=<DB_PASSWORD>; OPTION=3; PORT=18001"
+                    con_updates.ConnectionString = "DRIVER={MySQL ODBC 3.51 Driver}; SERVER=localhost; DATABASE=updates_6714; UID=updates_user; PASSWORD=DB_PASSWORD_PLACEHOLDER; OPTION=3; PORT=18001"
 
                 Case Else
-                    con_updates.ConnectionString = "DRIVER={MySQL ODBC 3.51 Driver}; SERVER=localhost; DATABASE=updates; UID=updates_user; PASSWORD=<DB_PASSWORD>; OPTION=3; PORT=18001"
+                    con_updates.ConnectionString = "DRIVER={MySQL ODBC 3.51 Driver}; SERVER=localhost; DATABASE=updates; UID=updates_user; PASSWORD=DB_PASSWORD_PLACEHOLDER; OPTION=3; PORT=18001"
 
 
             End Select

@@ -1,0 +1,402 @@
+Imports System.Reflection
+Imports DalvoRia
+
+' The admin area (issue 8): stock editor, extended data, key layout, delivery, purchase orders,
+' customer accounts, custom fields and settings pages, each through its form's own handlers, on
+' blank databases in a temporary install folder.
+Public Class AdminTests
+    Implements IDisposable
+
+    Private ReadOnly folder As New InstallFolder
+    Private ReadOnly closer As New MsgBoxCloser
+    Private ReadOnly inputs As New InputBoxAnswerer
+    Private ReadOnly admin As admin_screen
+
+    Public Sub New()
+        Dim blank As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Database", "DB_BLANK")
+        For Each f In {"settings.mdb", "epos-db.mdb"}
+            File.Copy(Path.Combine(blank, f), Path.Combine(folder.Dir, "Database", f))
+            File.Copy(Path.Combine(blank, f), Path.Combine(folder.Dir, "Database", "DB_BLANK", f))
+        Next
+        terminal_screen.path = folder.Dir
+        terminal_screen.web_sync_enable = False
+        terminal_screen.logged_in = -1
+        terminal_screen.label_buffer.Clear()
+        db_sync.validate_db()
+        ' The till's own settings as load_data leaves them: the admin screen's copy.
+        terminal_screen.ds = New DataSet
+        terminal_screen.ds.Tables.Add("settings").Columns.Add("terminal_mode", GetType(Integer))
+        terminal_screen.ds.Tables("settings").Rows.Add(0)
+        admin = Global.DalvoRia.My.MyProject.Forms.admin_screen
+        admin.Show()
+        Application.DoEvents()
+        terminal_screen.ds = New DataSet
+        terminal_screen.ds.Tables.Add(admin.ds.Tables("settings").Copy())
+        terminal_screen.ds.Tables.Add(admin.ds.Tables("users").Copy())
+        terminal_screen.ds.Tables("settings").Rows(0)("till_vat_inclusive") = True
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+            If f IsNot admin AndAlso Not f.GetType.Assembly Is GetType(Form).Assembly Then f.Dispose()
+        Next
+        admin.Close()
+        inputs.Dispose()
+        closer.Dispose()
+        folder.Dispose()
+    End Sub
+
+    Private Shared Function Run(ByVal target As Object, ByVal handler As String, ParamArray args() As Object) As Object
+        Return target.GetType.GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(target, args)
+    End Function
+
+    Private Shared Function Stored(ByVal table As String, ByVal key As String, ByVal id As Object) As DataRow
+        Return New GeneralFunctions.DBFunctions().GetSingleRow(table, key, id)
+    End Function
+
+    Private Shared Sub Enter(ByVal form As Object, ByVal handler As String, ByVal box As TextBox, ByVal text As String)
+        box.Text = text
+        Run(form, handler, box, New KeyPressEventArgs(Chr(13)))
+    End Sub
+
+    ' A stock item through the editor, as a user adds one.
+    Private Function AddItem(ByVal code As String, ByVal barcode As String, ByVal price As String, Optional ByVal track As Boolean = True) As DataRow
+        admin.btn_new_item.PerformClick()
+        admin.txt_code.Text = code
+        admin.txt_barcode.Text = barcode
+        admin.txt_description.Text = "Item " & code
+        admin.txt_retail.Text = price
+        admin.txt_tax_rate.Text = "20"
+        admin.txt_cost.Text = "1.00"
+        admin.check_track_level.Checked = track
+        admin.txt_stock_level.Text = "10"
+        admin.btn_save_item.PerformClick()
+        Return Stored("stock", "item_id", code)
+    End Function
+
+    <Fact>
+    Public Sub Stock_item_added_edited_and_deleted()
+        Dim row = AddItem("A100", "5000001", "2.40")
+        Assert.Equal("5000001", row("item_barcode"))
+        Assert.Equal(2.4D, CDec(row("item_retail")))
+        Assert.Equal(-1D, CDec(row("price_half")))
+
+        admin.txt_retail.Text = "3.00"
+        admin.btn_save_item.PerformClick()
+        Assert.Equal(3D, CDec(Stored("stock", "item_id", "A100")("item_retail")))
+
+        closer.Replies.Enqueue(DialogResult.Yes)
+        admin.btn_delete_item.PerformClick()
+        Assert.Empty(admin.ds.Tables("stock").Select("item_id='A100'"))
+        Assert.ThrowsAny(Of Exception)(Function() Stored("stock", "item_id", "A100"))
+    End Sub
+
+    <Fact>
+    Public Sub Editor_refuses_a_barcode_already_in_use()
+        AddItem("A1", "777", "1.00")
+        AddItem("A2", "777", "1.00")
+        Assert.Contains(closer.Texts, Function(t) t.Contains("already has this barcode"))
+        Assert.Empty(admin.ds.Tables("stock").Select("item_id='A2'"))
+    End Sub
+
+    <Fact>
+    Public Sub Scan_in_editor_finds_item_by_barcode()
+        AddItem("B1", "123456", "1.00")
+        admin.btn_new_item.PerformClick()
+        Enter(admin, "txt_code_KeyPress", admin.txt_code, "123456")
+        Assert.Equal("B1", admin.selected_stock(0)("item_id"))
+        Assert.Equal("Item B1", admin.txt_description.Text)
+    End Sub
+
+    <Fact>
+    Public Sub Stock_not_found_opens_a_new_item_with_the_scanned_code()
+        admin.Hide()   ' as a closed dialog
+        admin.txt_code.Text = "99887766"
+        admin.txt_barcode.Text = "99887766"
+        admin.Show()
+        Assert.Equal(DataRowState.Detached, admin.selected_stock(0).RowState)
+        Assert.Equal("99887766", admin.txt_barcode.Text)
+        admin.txt_description.Text = "Found later"
+        admin.btn_save_item.PerformClick()
+        Assert.Equal("99887766", Stored("stock", "item_id", "99887766")("item_barcode"))
+    End Sub
+
+    <Fact>
+    Public Sub Extended_item_data_saved_through_measures_and_kept_by_item_save()
+        AddItem("M1", "", "4.00")
+        Dim m As New measures
+        m.Show()
+        Assert.Equal("4.00", m.txt_price_single.Text)
+        m.check_half.Checked = True
+        m.txt_price_half.Text = "2.20"
+        m.check_age.Checked = True
+        m.txt_age.Text = "18"
+        m.check_refund_auth.Checked = True
+        m.btn_save.PerformClick()
+        admin.txt_description.Text = "Renamed"
+        admin.btn_save_item.PerformClick()
+        Dim row = Stored("stock", "item_id", "M1")
+        Assert.Equal(2.2D, CDec(row("price_half")))
+        Assert.Equal(18, CInt(row("required_age")))
+        Assert.True(CBool(row("refund_auth")))
+        Assert.Equal("Renamed", row("item_description"))
+    End Sub
+
+    <Fact>
+    Public Sub Key_group_arranged_by_drag_and_saved()
+        For Each code In {"U1", "U2"}
+            AddItem(code, "", "1.00")
+            admin.cb_ud_set.SelectedIndex = 0
+            admin.cb_ud_key.SelectedIndex = 2
+            admin.btn_ud_assign.PerformClick()
+        Next
+        Dim ud_set = admin.cb_ud_set.SelectedValue
+        Assert.Equal(ud_set & ".3.2.0", Stored("stock", "item_id", "U2")("item_udkey"))
+
+        Dim f As New UDLayout With {.SelectedSet = ud_set, .SelectedUDKey = 3}
+        f.Show()
+        Dim keys = f.Panel.Controls.Cast(Of Control).Where(Function(c) c.Tag IsNot Nothing).ToList
+        Dim first = keys.First(Function(c) c.TabIndex = 1), second = keys.First(Function(c) c.TabIndex = 2)
+        Dim press As New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)
+        Run(f, "DownHandler", second, press)
+        second.Location = first.Location
+        Run(f, "UpHandler", second, press)
+        f.btn_save.PerformClick()
+        Assert.Equal(ud_set & ".3.1.0", Stored("stock", "item_id", "U2")("item_udkey"))
+        Assert.Equal(ud_set & ".3.2.0", Stored("stock", "item_id", "U1")("item_udkey"))
+    End Sub
+
+    <Fact>
+    Public Sub Delivery_adds_the_quantity_once_and_counts_labels()
+        AddItem("D1", "4001", "1.00")
+        Dim d As New delivery
+        d.Show()
+        d.btn_barcode.PerformClick()
+        Enter(d, "txt_code_KeyPress", d.txt_code, "4001")
+        Assert.Equal("10", d.txt_current_quantity.Text)
+        d.check_labels.Checked = True
+        d.txt_delivery_quantity.Text = "6"
+        d.btn_add_stock.PerformClick()
+        Assert.Equal(16, CInt(Stored("stock", "item_id", "D1")("item_stock_level")))
+        Assert.Equal(6, terminal_screen.label_buffer("D1"))
+        d.Close()
+        Assert.Equal("D1", admin.selected_stock(0)("item_id"))
+        Assert.Equal("16", admin.txt_stock_level.Text)
+    End Sub
+
+    <Fact>
+    Public Sub Delivery_refused_for_an_untracked_item_and_a_taken_barcode()
+        AddItem("D2", "4002", "1.00", track:=False)
+        AddItem("D3", "4003", "1.00")
+        Dim d As New delivery
+        d.Show()
+        d.btn_stock_code.PerformClick()
+        Enter(d, "txt_code_KeyPress", d.txt_code, "D2")
+        Enter(d, "txt_delivery_quantity_KeyPress", d.txt_delivery_quantity, "5")
+        Assert.Contains(closer.Texts, Function(t) t.Contains("does not have a valid current stock level"))
+        Assert.Equal(10, CInt(Stored("stock", "item_id", "D2")("item_stock_level")))
+
+        Enter(d, "txt_code_KeyPress", d.txt_code, "D3")
+        d.btn_edit_data.PerformClick()
+        d.txt_barcode.Text = "4002"
+        Enter(d, "txt_delivery_quantity_KeyPress", d.txt_delivery_quantity, "5")
+        Assert.Contains(closer.Texts, Function(t) t.Contains("already has this barcode"))
+        Assert.Equal(10, CInt(Stored("stock", "item_id", "D3")("item_stock_level")))
+    End Sub
+
+    ' A reorder of two items from supplier 1, imported and saved as a new order.
+    Private Function NewOrder() As purchase_orders
+        Dim supplier = admin.ds.Tables("suppliers").Rows.Add()
+        supplier("supplier_name") = "Acme"
+        admin.btn_save_settings.PerformClick()
+        AddItem("P1", "", "1.00")
+        AddItem("P2", "", "1.00", track:=False)
+        Dim reorder As New DataTable
+        reorder.Columns.Add("Line") : reorder.Columns.Add("Qty") : reorder.Columns.Add("Code")
+        reorder.Rows.Add("001", "4", "P1")
+        reorder.Rows.Add("002", "2", "P2")
+        Global.DalvoRia.My.MyProject.Forms.reports.IsSpecificSupplier = True
+        Dim po As New purchase_orders With {.ReorderPOTable = reorder, .ReorderSupplier = Stored("suppliers", "supplier_name", "Acme")("supplier_id")}
+        po.Show()
+        po.btn_import_reorder.PerformClick()
+        Return po
+    End Function
+
+    <Fact>
+    Public Sub Purchase_order_states_refused_out_of_order_and_stock_added_once()
+        Dim po = NewOrder()
+        po.cb_state.SelectedIndex = 2
+        Assert.Contains(closer.Texts, Function(t) t.Contains("must save the current order"))
+        Assert.Equal(0, po.cb_state.SelectedIndex)
+
+        po.btn_notes_supplier.PerformClick()
+        po.txt_notes.Text = "Deliver to the back door"
+        po.btn_save.PerformClick()
+        Dim saved = Stored("purchase_orders", "po_number", "1001")
+        Assert.Equal("Deliver to the back door", saved("po_supplier_notes"))
+
+        po.cb_state.SelectedIndex = 5
+        Assert.Contains(closer.Texts, Function(t) t.Contains("open quantities"))
+        closer.Replies.Enqueue(DialogResult.Yes)   ' auto complete
+        closer.Replies.Enqueue(DialogResult.Yes)   ' add to stock
+        po.cb_state.SelectedIndex = 4
+        Dim until = Now.AddSeconds(20)
+        While po.btn_import_reorder.Enabled = False Or CInt(Stored("stock", "item_id", "P1")("item_stock_level")) = 10
+            Application.DoEvents()
+            If Now > until Then Exit While
+        End While
+        Application.DoEvents()
+        Assert.Equal(14, CInt(Stored("stock", "item_id", "P1")("item_stock_level")))
+        Assert.Equal(10, CInt(Stored("stock", "item_id", "P2")("item_stock_level")))
+
+        po.btn_add_stock.PerformClick()
+        Assert.Contains(closer.Texts, Function(t) t.Contains("has not generated any stock additions"))
+        Assert.Equal(14, CInt(Stored("stock", "item_id", "P1")("item_stock_level")))
+        po.cb_state.SelectedIndex = 3
+        Assert.Contains(closer.Texts, Function(t) t.Contains("already been delivered"))
+    End Sub
+
+    <Fact>
+    Public Sub Customer_account_numbers_and_credit_debit_balance()
+        Dim acc = Global.DalvoRia.My.MyProject.Forms.accounts
+        acc.Show()
+        acc.btn_new.PerformClick()
+        Assert.Equal("1", acc.txt_acc_no.Text)
+        acc.rb_business.Checked = True
+        acc.txt_name.Text = "Bakery Ltd"
+        acc.btn_save.PerformClick()
+        acc.btn_new.PerformClick()
+        Assert.Equal("2", acc.txt_acc_no.Text)
+        acc.txt_name.Text = ""
+        acc.btn_save.PerformClick()
+        Assert.Contains(closer.Texts, Function(t) t.Contains("can't be blank"))
+
+        acc.lv_business.Items(0).Selected = True
+        inputs.Replies.Enqueue("25")
+        inputs.Replies.Enqueue("Opening credit")
+        closer.Replies.Enqueue(DialogResult.Yes)
+        acc.btn_credit.PerformClick()
+        acc.lv_business.Items(0).Selected = True
+        inputs.Replies.Enqueue("80")
+        inputs.Replies.Enqueue("Goods on account")
+        closer.Replies.Enqueue(DialogResult.Yes)
+        acc.btn_debit.PerformClick()
+        Assert.Equal(-25D, CDec(Stored("accounts", "transaction_type", "ACC CREDIT")("customer_balance")))
+        Assert.Equal(55D, CDec(Stored("accounts", "transaction_type", "ACC DEBIT")("customer_balance")))
+        acc.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Transaction_detail_shows_the_selected_account_transaction()
+        Dim acc = Global.DalvoRia.My.MyProject.Forms.accounts
+        acc.Show()
+        Dim sale As New DataTable
+        sale.Columns.Add("transaction_id") : sale.Columns.Add("transaction_items") : sale.Columns.Add("transaction_payment_type")
+        acc.SelectedTransaction = sale.Rows.Add(7, "A1|Bread||2|1.20|2.40|0|1|0|,A2|Jam|2|3.00|6.00|20|1", "Account=8.40")
+        Dim detail = Global.DalvoRia.My.MyProject.Forms.trans_detail
+        detail.Owner = acc
+        detail.Show()
+        Assert.Equal({"Bread", "Jam"}, detail.lv_items.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text))
+        Assert.Equal("8.40", detail.lv_payments.Items(0).SubItems(1).Text)
+        Assert.False(detail.btn_custom.Visible)
+        detail.Close()
+        acc.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Statement_period_covers_whole_days_and_survives_OK()
+        Dim prompt = Global.DalvoRia.My.MyProject.Forms.statement_days_prompt
+        Dim h = Answering(Of statement_days_prompt)(Sub(f)
+                                                         f.dtp_start.Value = New Date(2024, 3, 1)
+                                                         f.dtp_end.Value = New Date(2024, 3, 31, 9, 0, 0)
+                                                         f.OK_Button.PerformClick()
+                                                     End Sub)
+        Assert.Equal(DialogResult.OK, prompt.ShowDialog())
+        RemoveHandler Application.Idle, h
+        Assert.False(prompt.IsDisposed)
+        Assert.Equal(New Date(2024, 3, 1), prompt.StartDate)
+        Assert.Equal(New Date(2024, 4, 1).AddTicks(-1), prompt.EndDate)
+        prompt.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Custom_fields_kept_for_the_current_sale()
+        terminal_screen.ds.Tables("settings").Rows(0)("custom_field_name_1") = "Table"
+        Dim f As New custom
+        f.Show()
+        f.txt_1.Text = "12"
+        f.btn_save.PerformClick()
+        Assert.Equal("12", terminal_screen.CustomText1)
+    End Sub
+
+    <Fact>
+    Public Sub Settings_pages_store_smtp_user_password_and_receipt_type()
+        admin.ds.Tables("smtp_settings").Rows(0)("server_address") = "127.0.0.1"
+        admin.ds.Tables("users").Rows.Add()("user_display_name") = "Ann"
+        admin.TabControl1.SelectedTab = admin.grid_users.Parent
+        Dim last = admin.grid_users.Rows.Cast(Of DataGridViewRow).Last(Function(r) Not r.IsNewRow)
+        admin.grid_users.CurrentCell = last.Cells("user_display_name")
+        admin.txt_user_password.Text = "s3cret"
+        admin.btn_set_password.PerformClick()
+        admin.btn_save_settings.PerformClick()
+        Assert.Equal("127.0.0.1", Stored("smtp_settings", "settings_id", admin.ds.Tables("smtp_settings").Rows(0)("settings_id"))("server_address"))
+        Dim crypt As New GeneralFunctions.CryptBase64
+        Assert.Equal(crypt.EncodeString("s3cret"), Stored("users", "user_display_name", "Ann")("user_password"))
+
+        Dim h = Answering(Of receipt_type_selector)(Sub(f)
+                                                         f.check_slip.Checked = True
+                                                         f.check_a4.Checked = True
+                                                         f.check_email.Checked = False
+                                                         f.btn_save.PerformClick()
+                                                     End Sub)
+        admin.btn_receipt_types.PerformClick()
+        RemoveHandler Application.Idle, h
+        admin.load_data()
+        Assert.Equal(2, CInt(admin.ds.Tables("settings").Rows(0)("receipt_type")))
+    End Sub
+
+    ' Answers a modal dialog of type T from inside its loop; remove the handler afterwards.
+    Private Shared Function Answering(Of T As Form)(ByVal answer As Action(Of T)) As EventHandler
+        Dim h As EventHandler = Sub(s, e)
+                                    For Each f In Application.OpenForms.OfType(Of T).Where(Function(x) x.Visible).ToList
+                                        answer(f)
+                                    Next
+                                End Sub
+        AddHandler Application.Idle, h
+        Return h
+    End Function
+End Class
+
+' Answers VB InputBox prompts (under Mono a plain Form holding a TextBox) with the queued texts,
+' or with their default text when none is queued.
+Public Class InputBoxAnswerer
+    Implements IDisposable
+
+    Public ReadOnly Replies As New Queue(Of String)
+    Private ReadOnly answered As New HashSet(Of Form)
+    Private ReadOnly tick As New Threading.Timer(AddressOf Poll, Nothing, 100, 100)
+
+    Private Sub Poll(ByVal state As Object)
+        If Not Threading.Monitor.TryEnter(answered) Then Exit Sub
+        Try
+            For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+                If f.GetType Is GetType(Form) AndAlso f.Visible AndAlso f.IsHandleCreated AndAlso Not answered.Contains(f) AndAlso f.Controls.OfType(Of TextBox).Any Then
+                    answered.Add(f)
+                    Dim reply As String = If(Replies.Count > 0, Replies.Dequeue(), Nothing)
+                    Dim box As Form = f
+                    f.BeginInvoke(New MethodInvoker(Sub()
+                                                        If reply IsNot Nothing Then box.Controls.OfType(Of TextBox).First.Text = reply
+                                                        box.DialogResult = DialogResult.OK
+                                                    End Sub))
+                End If
+            Next
+        Catch ex As InvalidOperationException
+        Finally
+            Threading.Monitor.Exit(answered)
+        End Try
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        tick.Dispose()
+    End Sub
+End Class

@@ -1,0 +1,42 @@
+#!/bin/bash
+# Builds the suite and runs the tests under Mono and Xvfb; ends with "N passed, N failed".
+# Services: every stubs/*/service.sh is sourced with "start" before the run and "stop" after.
+set -euo pipefail
+root="$(cd "$(dirname "$0")/.." && pwd)"
+cd "$root"
+
+dotnet build Suite.sln -nologo -v q "$@"
+
+runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
+run="$(mktemp -d /tmp/suite-tests.XXXXXX)"
+mkdir -p "$run/registry" "$run/home" "$run/tmp"
+export MONO_REGISTRY_PATH="$run/registry" STUB_LOG="$run/stubs-bin.log" TEST_RUN_DIR="$run"
+export PATH="$root/stubs/bin:$PATH" MONO_IOMAP=all LANG=en_GB.UTF-8 LC_ALL=en_GB.UTF-8
+
+services=()
+stop_services() {
+  for s in "${services[@]}"; do source "$s" stop || true; done
+}
+trap stop_services EXIT
+for s in "$root"/stubs/*/service.sh; do
+  [ -f "$s" ] || continue
+  services+=("$s")
+  source "$s" start
+done
+
+rc=0
+HOME="$run/home" TMPDIR="$run/tmp" timeout "${TEST_TIMEOUT:-2400}" xvfb-run -a -s "-screen 0 1280x1024x24" \
+  mono "$runner" tests/bin/Debug/net48/Tests.exe -noshadow -parallel none -verbose -xml "$run/results.xml" || rc=$?
+
+python3 - "$run/results.xml" <<'PY' || rc=1
+import sys, xml.etree.ElementTree as ET
+try:
+    asm = ET.parse(sys.argv[1]).getroot().findall("assembly")
+except Exception:
+    asm = []
+passed = sum(int(a.get("passed", 0)) for a in asm)
+failed = sum(int(a.get("failed", 0)) + int(a.get("errors", 0)) for a in asm)
+print(f"{passed} passed, {failed} failed")
+sys.exit(1 if failed or not asm else 0)
+PY
+exit $rc
