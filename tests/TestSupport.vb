@@ -56,7 +56,6 @@ Public Class MsgBoxCloser
             Dim def = CInt(box_type.GetField("msgbox_default", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)) \ 256
             box.DialogResult = buttons(def).DialogResult
         End If
-        box.BeginInvoke(New MethodInvoker(Sub() box.Close()))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

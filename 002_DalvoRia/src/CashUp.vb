@@ -679,7 +679,7 @@ Public Class CashUp
     Private Sub CalculateCashUpTotals()
         For Each Row As DataRow In ds.Tables("transactions").Rows
 
-            TotalCharges += Row("transaction_charge")
+            TotalCharges += Row("transaction_charge_value")
 
             Dim PaymentDetails() As String = Split(Row("transaction_payment_type"), ",")
 

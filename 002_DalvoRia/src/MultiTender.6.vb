@@ -248,6 +248,7 @@ Partial Public Class MultiTender
                     End If
                 End If
             End If
+            Return True
         Else
 
         End If

@@ -431,12 +431,15 @@ Partial Public Class terminal_screen
             'If all the custom build buttons are hidden, hide the custom build button
             If ds.Tables("settings").Rows(0).Item("custom_field_name_1") = "-1" And ds.Tables("settings").Rows(0).Item("custom_field_name_2") = "-1" And ds.Tables("settings").Rows(0).Item("custom_field_name_3") = "-1" Then
                 btn_custom.Hide()
+                ' Mono's table layout keeps a hidden control in its cell, so it moves aside first.
+                TableLayoutPanel7.SetColumn(btn_custom, 1)
                 TableLayoutPanel7.SetColumn(btn_complete, 0)
                 TableLayoutPanel7.SetColumnSpan(btn_complete, 2)
             Else
                 btn_custom.Show()
                 TableLayoutPanel7.SetColumn(btn_complete, 1)
                 TableLayoutPanel7.SetColumnSpan(btn_complete, 1)
+                TableLayoutPanel7.SetColumn(btn_custom, 0)
             End If
         End If
     End Sub

@@ -506,10 +506,10 @@ Partial Public Class terminal_screen
         End If
         Dim smtp As DataRow = ds.Tables("smtp_settings").Rows(0)
         Try
-            Dim client As New SmtpClient(smtp("server_address"))
-            client.Credentials = New Net.NetworkCredential(smtp("email_account"), smtp("email_password"))
+            Dim client As New SmtpClient(CStr(smtp("server_address")))
+            client.Credentials = New Net.NetworkCredential(CStr(smtp("email_account")), CStr(smtp("email_password")))
             client.EnableSsl = smtp("ssl_enable")
-            client.Send(New MailMessage(smtp("email_account"), EmailAddress, Subject, ReceiptText))
+            client.Send(New MailMessage(CStr(smtp("email_account")), EmailAddress, Subject, ReceiptText))
             WriteSysLog("<TS> Receipt emailed to " & EmailAddress)
         Catch ex As Exception
             MsgBox("An error occurred whilst sending the receipt email! Please check the SMTP settings in admin." & vbNewLine & vbNewLine & ex.Message, MsgBoxStyle.Exclamation)

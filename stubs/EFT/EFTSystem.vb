@@ -17,7 +17,8 @@ Public Class EFTSystem
     Public Function Initialise() As Boolean
         Try
             Dim ds As New DataSet
-            Dim da As New OleDbDataAdapter("SELECT * FROM eft_settings", "PROVIDER=Microsoft.Jet.OLEDB.4.0;Data Source = " & terminal_screen.path & "\Database\settings.mdb")
+            Dim con As New OleDbConnection("PROVIDER=Microsoft.Jet.OLEDB.4.0;Data Source = " & terminal_screen.path & "\Database\settings.mdb")
+            Dim da As New OleDbDataAdapter("SELECT * FROM eft_settings", con)
             da.Fill(ds, "eft_settings")
             eft = ds.Tables("eft_settings").Rows(0)
             Return True

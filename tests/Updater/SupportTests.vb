@@ -4,7 +4,8 @@ Public Class SupportTests
     Private Const SharesKey As String = "SYSTEM\CurrentControlSet\Services\LanmanServer\Shares"
 
     Private Shared Function PartExe(ByVal part As String, ByVal exe As String) As String
-        Return Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", part, "src", "bin", "Debug", "net48", exe))
+        Dim config = Path.GetFileName(Path.GetDirectoryName(AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c)))   ' tests/bin/<config>/net48
+        Return Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", part, "src", "bin", config, "net48", exe))
     End Function
 
     Private Shared Function ShareRecord() As String()

@@ -146,7 +146,11 @@ Public Class UpdateTests
         If IsChild(name) Then
             Using closer As New MsgBoxCloser With {.Echo = True}
                 Started()
-                UpdateToLatest(NewForm1(), closer)
+                Dim f = NewForm1()
+                Check(f)
+                closer.Replies.Enqueue(DialogResult.Yes)
+                Handle(f, "btn_update_final_Click")
+                Threading.Thread.Sleep(30000)   ' the worker's own box; this thread leaves the display to it
             End Using
             Return
         End If

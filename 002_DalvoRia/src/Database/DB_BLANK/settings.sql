@@ -1,0 +1,45 @@
+-- Blank settings.mdb (a SQLite file read through the Jet stand-in in stubs/OleDb).
+-- The base settings table with its one row; db_sync.validate_db adds the later columns,
+-- eft_settings and terminal_float on first start. Column types keep Jet's names, written as
+-- the stand-in turns the Jet DDL into SQLite's.
+CREATE TABLE settings (
+  settings_id INTEGER CONSTRAINT settings_id PRIMARY KEY AUTOINCREMENT,
+  business_name TEXT(50) COLLATE NOCASE,
+  business_address TEXT(255) COLLATE NOCASE,
+  business_tel TEXT(50) COLLATE NOCASE,
+  business_vat TEXT(50) COLLATE NOCASE,
+  default_tax_rate SINGLE,
+  terminal_mode SMALLINT,
+  server_ip TEXT(50) COLLATE NOCASE,
+  station_number SMALLINT,
+  login_disable YESNO NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+  login_timeout SMALLINT,
+  rs232_enable YESNO NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+  printer_port_name TEXT(20) COLLATE NOCASE,
+  display_enable YESNO NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+  display_port_name TEXT(20) COLLATE NOCASE,
+  cash_drawer_enable YESNO NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+  autocut_enable YESNO NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+  auto_print_disable YESNO NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+  print_prompt YESNO NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+  itemised_receipt YESNO NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+  vat_portion YESNO NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+  prompt_return_stock YESNO NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+  prompt_single_void YESNO NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+  stock_prompt YESNO NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+  fast_entry YESNO NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+  receipt_footer TEXT(255) COLLATE NOCASE,
+  label_width INT,
+  label_height INT,
+  backup_path TEXT(50) COLLATE NOCASE,
+  ud1_name TEXT(40) COLLATE NOCASE, ud2_name TEXT(40) COLLATE NOCASE, ud3_name TEXT(40) COLLATE NOCASE,
+  ud4_name TEXT(40) COLLATE NOCASE, ud5_name TEXT(40) COLLATE NOCASE, ud6_name TEXT(40) COLLATE NOCASE,
+  ud7_name TEXT(40) COLLATE NOCASE, ud8_name TEXT(40) COLLATE NOCASE, ud9_name TEXT(40) COLLATE NOCASE,
+  ud10_name TEXT(40) COLLATE NOCASE, ud11_name TEXT(40) COLLATE NOCASE, ud12_name TEXT(40) COLLATE NOCASE
+);
+INSERT INTO settings (settings_id, business_name, business_address, business_tel, business_vat, default_tax_rate,
+  terminal_mode, server_ip, station_number, login_timeout, printer_port_name, display_port_name, receipt_footer,
+  label_width, label_height, backup_path, ud1_name, ud2_name, ud3_name, ud4_name, ud5_name, ud6_name,
+  ud7_name, ud8_name, ud9_name, ud10_name, ud11_name, ud12_name)
+VALUES (1, '', '', '', '', 20, 0, '127.0.0.1', 1, 0, 'COM1', 'COM2', '', 90, 50, '',
+  'UD1', 'UD2', 'UD3', 'UD4', 'UD5', 'UD6', 'UD7', 'UD8', 'UD9', 'UD10', 'UD11', 'UD12');

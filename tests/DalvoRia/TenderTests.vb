@@ -1,0 +1,430 @@
+Imports System.Reflection
+Imports DalvoRia
+
+' The payment screen, its receipts, the chip & PIN stand-in, the settings forms and the Z report
+' (issue 7). The till is started on a fresh install folder behind the licence gate (its popup
+' cancelled); items are scanned into the till and the payment screen is worked by its own buttons.
+Public Class TenderTests
+    Implements IDisposable
+
+    Private ReadOnly inst As New InstallFolder
+    Private ReadOnly closer As New MsgBoxCloser
+    Private ReadOnly till As terminal_screen
+    Private mt As MultiTender
+
+    Public Sub New()
+        Dim blanks = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Database", "DB_BLANK")
+        For Each f In {"settings.mdb", "epos-db.mdb"}
+            File.Copy(Path.Combine(blanks, f), Path.Combine(inst.Dir, "Database", "DB_BLANK", f))
+        Next
+        terminal_screen.checkout = New DataTable
+        terminal_screen.ds = New DataSet
+        GetType(db_sync).GetField("ds", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, New DataSet)
+        terminal_screen.eft_enable = False
+        terminal_screen.IsAccountPayment = False
+        Using t As New Threading.Timer(AddressOf cancel_popup, Nothing, 200, 200)
+            till = DalvoRia.My.MyProject.Forms.terminal_screen
+            till.Show()
+        End Using
+        exec("settings.mdb", "UPDATE settings SET till_vat_inclusive = True, login_timeout = 0")
+        terminal_screen.ds.Tables("settings").Rows(0)("till_vat_inclusive") = True
+        exec("epos-db.mdb", "INSERT INTO stock (item_id, item_barcode, item_description, item_cost_incvat, item_retail, item_tax_rate, item_stock_level, item_promo_type, item_promo_quantity, item_promo_discount, item_box_code, item_box_quantity, item_box_cost, item_udkey, item_ud_index) VALUES ('T10', '1010', 'Ten', 4, 10, 20, 10, 0, 0, 0, '', 0, 0, '-1', 0)")
+        exec("epos-db.mdb", "INSERT INTO stock (item_id, item_barcode, item_description, item_cost_incvat, item_retail, item_tax_rate, item_stock_level, item_promo_type, item_promo_quantity, item_promo_discount, item_box_code, item_box_quantity, item_box_cost, item_udkey, item_ud_index) VALUES ('T40', '1040', 'Forty', 20, 40, 20, 10, 0, 0, 0, '', 0, 0, '-1', 0)")
+        terminal_screen.reload_stock_data()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        EFTSystem.NextResult = Nothing
+        If mt IsNot Nothing AndAlso Not mt.IsDisposed Then
+            pump(Function() Not mt.TransactionWorker.IsBusy)
+            mt.Dispose()
+        End If
+        till.Dispose()
+        closer.Dispose()
+        inst.Dispose()
+    End Sub
+
+    Private Sub cancel_popup(ByVal state As Object)
+        Try
+            For Each f In Application.OpenForms.OfType(Of registration_popup).ToList
+                If f.Visible AndAlso f.IsHandleCreated AndAlso f.Tag Is Nothing Then
+                    f.Tag = "cancelled"
+                    f.BeginInvoke(New MethodInvoker(AddressOf f.Cancel_Button.PerformClick))
+                End If
+            Next
+        Catch ex As InvalidOperationException
+        End Try
+    End Sub
+
+    Private Sub exec(ByVal db As String, ByVal sql As String)
+        Dim asm = GetType(terminal_screen).Assembly
+        Dim con As Object = Activator.CreateInstance(asm.GetType("System.Data.OleDb.OleDbConnection"), "PROVIDER=Microsoft.Jet.OLEDB.4.0;Data Source = " & inst.Dir & "/Database/" & db)
+        con.Open()
+        Activator.CreateInstance(asm.GetType("System.Data.OleDb.OleDbCommand"), sql, con).ExecuteNonQuery()
+        con.Close()
+    End Sub
+
+    Private Function query(ByVal db As String, ByVal sql As String) As DataTable
+        Dim asm = GetType(terminal_screen).Assembly
+        Dim con As Object = Activator.CreateInstance(asm.GetType("System.Data.OleDb.OleDbConnection"), "PROVIDER=Microsoft.Jet.OLEDB.4.0;Data Source = " & inst.Dir & "/Database/" & db)
+        Dim t As New DataTable
+        Dim da As Object = Activator.CreateInstance(asm.GetType("System.Data.OleDb.OleDbDataAdapter"), sql, con)
+        da.Fill(t)
+        Return t
+    End Function
+
+    Private Shared Sub pump(ByVal until As Func(Of Boolean), Optional ByVal seconds As Integer = 20)
+        Dim sw = Stopwatch.StartNew
+        Do Until until() OrElse sw.Elapsed.TotalSeconds > seconds
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Assert.True(until(), "timed out")
+    End Sub
+
+    Private Sub sell(ByVal ParamArray barcodes() As String)
+        For Each b In barcodes
+            till.txt_input.Text = b
+            till.scanned("barcode")
+        Next
+    End Sub
+
+    ' Complete Sale, as the till opens the payment screen (its default instance).
+    Private Sub pay()
+        till.Timer1.Enabled = False
+        mt = DalvoRia.My.MyProject.Forms.MultiTender
+        mt.Show()
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Sub keys(ByVal form As MultiTender, ByVal text As String)
+        For Each c In text
+            CType(CallByName(form, If(c = "."c, "btn_decimal", "btn_" & c), CallType.Get), Button).PerformClick()
+        Next
+    End Sub
+
+    ' Complete Sale, then answer each "press 'Complete Sale'" step until the screen closes.
+    Private Sub complete()
+        mt.btn_confirm.PerformClick()
+        Dim sw = Stopwatch.StartNew
+        Do Until mt.IsDisposed OrElse sw.Elapsed.TotalSeconds > 30
+            If mt.lab_instructions.Text.Contains("press 'Complete Sale'") Or mt.lab_instructions.Text.Contains("Press 'Complete Sale'") Then
+                Dim item As ToolStripItem = mt.btn_confirm
+                GetType(ToolStripItem).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(item, {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+                wait(800)
+                GetType(ToolStripItem).GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(item, {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+                wait(300)
+                If Not mt.IsDisposed Then mt.lab_instructions.Text = ""
+            End If
+            wait(50)
+        Loop
+        Assert.True(mt.IsDisposed, "sale not completed: " & String.Join(" | ", closer.Texts))
+    End Sub
+
+    Private Shared Sub wait(ByVal ms As Integer)
+        Dim sw = Stopwatch.StartNew
+        Do While sw.ElapsedMilliseconds < ms
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+    End Sub
+
+    Private Function last_transaction() As DataRow
+        Dim t = query("epos-db.mdb", "SELECT * FROM transactions ORDER BY transaction_id DESC")
+        Return If(t.Rows.Count > 0, t.Rows(0), Nothing)
+    End Function
+
+    Private Function float_value() As Decimal
+        Return CDec(query("settings.mdb", "SELECT float_value FROM settings").Rows(0)(0))
+    End Function
+
+    Private Sub add_customer(ByVal number As Integer, ByVal limit As Decimal, ByVal blocked As Boolean)
+        exec("epos-db.mdb", "INSERT INTO customers (customer_acc_number, customer_first_name, customer_surname, customer_business, customer_business_name, customer_credit_limit, customer_blocked, charge_type, customer_discount, customer_discount_break) VALUES (" & number & ", 'Ann', 'Smith', False, '', " & limit & ", " & blocked & ", 0, 0, 0)")
+    End Sub
+
+    <Fact>
+    Public Sub Cash_by_keypad_completes_sale_writes_transaction_stock_and_float()
+        sell("1010")
+        Dim float_before = float_value()
+        pay()
+        Assert.Equal(String.Format("{0:c}", 10), mt.txt_total.Text)
+        mt.btn_cash.PerformClick()
+        keys(mt, "20.00")
+        Assert.Equal("20.00", mt.txt_value.Text)
+        mt.btn_ok.PerformClick()
+        Assert.Equal(1, mt.lv_payments.Items.Count)
+        Assert.Equal(String.Format("{0:c}", 20), mt.txt_tendered.Text)
+        Assert.Equal(String.Format("{0:c}", 10), mt.txt_change.Text)
+        complete()
+        Dim t = last_transaction()
+        Assert.Equal("Cash=20.00,Change=10.00", t("transaction_payment_type"))
+        Assert.Equal(9, CInt(query("epos-db.mdb", "SELECT item_stock_level FROM stock WHERE item_id = 'T10'").Rows(0)(0)))
+        Assert.Equal(float_before + 10, float_value())
+        Assert.Equal(0, terminal_screen.checkout.Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub Quick_cash_then_exact_cheque_covers_the_sale()
+        sell("1040")
+        pay()
+        mt.btn_cash.PerformClick()
+        mt.btn_20pounds.PerformClick()
+        mt.btn_5pounds.PerformClick()
+        Assert.Equal("25.00", mt.txt_value.Text)
+        mt.btn_ok.PerformClick()
+        Assert.Equal(String.Format("{0:c}", -15), mt.txt_change.Text)
+        Assert.False(mt.btn_cash.Enabled)
+        mt.btn_cheque.PerformClick()
+        mt.btn_exact.PerformClick()
+        Assert.Equal(String.Format("{0:c}", 15), mt.lv_payments.Items(1).SubItems(1).Text)
+        Assert.Equal(String.Format("{0:c}", 0), mt.txt_change.Text)
+        Assert.False(mt.btn_credit_card.Enabled)
+        complete()
+        Assert.Equal("Cash=25.00,Cheque=15.00,Change=0.00", last_transaction()("transaction_payment_type"))
+    End Sub
+
+    <Theory>
+    <InlineData("Credit Card", "surcharge_cards", 2, 0.8)>
+    <InlineData("Debit Card", "surcharge_debitcards", 150, 0.5)>
+    Public Sub Card_surcharge_percentage_or_flat_and_the_sale_completes(ByVal type As String, ByVal setting As String, ByVal value As Integer, ByVal surcharge As Decimal)
+        exec("settings.mdb", "UPDATE settings SET " & setting & " = " & value)
+        sell("1040")
+        pay()
+        If type = "Credit Card" Then mt.btn_credit_card.PerformClick() Else mt.btn_debit_card.PerformClick()
+        Assert.True(mt.check_apply_surcharge.Checked)
+        mt.btn_exact.PerformClick()
+        Assert.Equal(String.Format("{0:c}", surcharge), mt.lv_payments.Items(0).SubItems(2).Text)
+        Assert.Equal(String.Format("{0:c}", 40 + surcharge), mt.txt_tendered.Text)
+        Assert.Equal(String.Format("{0:c}", 0), mt.txt_change.Text)
+        complete()
+        Dim t = last_transaction()
+        Assert.Equal(surcharge, CDec(t("transaction_charge_value")))
+        Assert.StartsWith(type & "=" & (40 + surcharge).ToString("0.00"), CStr(t("transaction_payment_type")))
+    End Sub
+
+    <Fact>
+    Public Sub Insufficient_funds_refused()
+        sell("1010")
+        pay()
+        mt.btn_cash.PerformClick()
+        mt.btn_5pounds.PerformClick()
+        mt.btn_ok.PerformClick()
+        mt.btn_confirm.PerformClick()
+        Assert.Contains(closer.Texts, Function(x) x.StartsWith("Insufficient funds"))
+        Assert.False(mt.TransactionWorker.IsBusy)
+        Assert.Null(last_transaction())
+    End Sub
+
+    <Fact>
+    Public Sub Card_only_change_must_equal_cashback()
+        exec("settings.mdb", "UPDATE eft_settings SET cashback_enable = True")
+        sell("1010")
+        pay()
+        mt.btn_credit_card.PerformClick()
+        keys(mt, "20.00")
+        mt.btn_ok.PerformClick()
+        mt.btn_confirm.PerformClick()
+        Assert.Contains(closer.Texts, Function(x) x.StartsWith("Change value is greater than cashback"))
+        ' Edit the line: £10 plus £10 cashback
+        mt.lv_payments.Items(0).Selected = True
+        Assert.Equal("Delete", mt.btn_cancel.Text)
+        mt.btn_clr.PerformClick()
+        keys(mt, "10.00")
+        mt.txt_cashback.Text = "10.00"
+        mt.btn_ok.PerformClick()
+        Assert.Equal(String.Format("{0:c}", 10), mt.txt_change.Text)
+        complete()
+        Assert.Equal("Credit Card=20.00,Change=10.00", last_transaction()("transaction_payment_type"))
+    End Sub
+
+    <Fact>
+    Public Sub Account_credit_limit_and_blocked_account_refused_then_account_sale_on_ledger()
+        add_customer(1001, 50, False)
+        add_customer(1002, 0, True)
+        sell("1040", "1040")
+        pay()
+        mt.btn_account.PerformClick()
+        mt.txt_acc_id.Text = "1001"
+        mt.txt_acc_id.Focus()
+        mt.btn_ok.PerformClick()
+        Assert.Contains("Ann Smith", mt.lab_account_name.Text)
+        mt.btn_exact.PerformClick()
+        Assert.Contains(closer.Texts, Function(x) x.StartsWith("This transaction would exceed this customers credit limit"))
+        Assert.Equal(0, mt.lv_payments.Items.Count)
+        mt.txt_acc_id.Text = "1002"
+        mt.txt_acc_id.Focus()
+        mt.btn_ok.PerformClick()
+        mt.btn_exact.PerformClick()
+        Assert.Contains(closer.Texts, Function(x) x.Contains("account has been blocked"))
+        Assert.Equal(0, mt.lv_payments.Items.Count)
+        ' Within the limit: £40 on account, £40 cash
+        mt.txt_acc_id.Text = "1001"
+        mt.txt_acc_id.Focus()
+        mt.btn_ok.PerformClick()
+        mt.btn_clr.PerformClick()
+        keys(mt, "40.00")
+        mt.btn_ok.PerformClick()
+        mt.btn_cash.PerformClick()
+        mt.btn_exact.PerformClick()
+        complete()
+        Dim ledger = query("epos-db.mdb", "SELECT * FROM accounts WHERE customer_acc_number = 1001")
+        Assert.Equal(1, ledger.Rows.Count)
+        Assert.Equal(40D, CDec(ledger.Rows(0)("customer_balance")))
+        Assert.Contains("Account=40.00", CStr(last_transaction()("transaction_payment_type")))
+    End Sub
+
+    <Fact>
+    Public Sub Account_payment_credits_the_customers_account()
+        add_customer(1001, 0, False)
+        For i = 1 To 3
+            till.btn_sale_mode.PerformClick()
+        Next
+        Assert.Equal("Acc Payment", till.lab_mode.Text)
+        pay()
+        Assert.Equal("Account", mt.txt_type.Text)
+        mt.txt_acc_id.Text = "1001"
+        mt.btn_ok.PerformClick()
+        keys(mt, "25.00")
+        mt.btn_ok.PerformClick()
+        Assert.Equal(String.Format("{0:c}", 25), mt.txt_total.Text)
+        mt.btn_cash.PerformClick()
+        mt.btn_exact.PerformClick()
+        complete()
+        Dim ledger = query("epos-db.mdb", "SELECT * FROM accounts WHERE customer_acc_number = 1001")
+        Assert.Equal("ACC CREDIT", ledger.Rows(0)("transaction_type"))
+        Assert.Equal(-25D, CDec(ledger.Rows(0)("transaction_value")))
+    End Sub
+
+    <Fact>
+    Public Sub Refund_pays_out_negative_cash()
+        till.btn_sale_mode.PerformClick()
+        Assert.Equal("Return", till.lab_mode.Text)
+        sell("1010")
+        pay()
+        Assert.Equal(String.Format("{0:c}", -10), mt.txt_total.Text)
+        mt.btn_cash.PerformClick()
+        mt.btn_exact.PerformClick()
+        Assert.Equal(String.Format("{0:c}", -10), mt.txt_tendered.Text)
+        Assert.Contains("refund total has now been covered", mt.lab_instructions.Text)
+        complete()
+        Assert.StartsWith("Cash=-10.00", CStr(last_transaction()("transaction_payment_type")))
+    End Sub
+
+    <Fact>
+    Public Sub Chip_and_pin_sale_saves_both_card_receipts()
+        exec("settings.mdb", "UPDATE eft_settings SET eft_enable = True")
+        terminal_screen.eft_enable = True
+        sell("1010")
+        pay()
+        Assert.Equal("EFT System Ready...", mt.lab_systems_status.Text)
+        mt.btn_debit_card.PerformClick()
+        mt.btn_exact.PerformClick()
+        complete()
+        Dim customer = File.ReadAllText(Path.Combine(inst.Dir, "Working", "customer_receipt.txt"))
+        Assert.StartsWith("CUSTOMER RECEIPT", customer)
+        Assert.Contains(String.Format("{0:c}", 10), customer)
+        Assert.StartsWith("MERCHANT RECEIPT", File.ReadAllText(Path.Combine(inst.Dir, "Working", "merchant_receipt.txt")))
+        Assert.StartsWith("Debit Card=10.00", CStr(last_transaction()("transaction_payment_type")))
+    End Sub
+
+    <Fact>
+    Public Sub Declined_card_voids_the_sale_and_leaves_it_open_for_another_tender()
+        exec("settings.mdb", "UPDATE eft_settings SET eft_enable = True")
+        terminal_screen.eft_enable = True
+        sell("1010")
+        pay()
+        mt.btn_credit_card.PerformClick()
+        mt.btn_exact.PerformClick()
+        EFTSystem.NextResult = "DECLINED"
+        mt.btn_confirm.PerformClick()
+        pump(Function() mt.btn_reject.Enabled And Not mt.TransactionWorker.IsBusy)
+        wait(300)
+        Assert.Equal("Card transaction declined!", mt.lab_systems_status.Text)
+        Assert.Equal("VOID", last_transaction()("transaction_payment_type"))
+        Assert.False(mt.IsDisposed)
+        ' delete the card line and pay cash instead
+        mt.lv_payments.Items(0).Selected = True
+        mt.btn_cancel.PerformClick()
+        Assert.Equal(0, mt.lv_payments.Items.Count)
+        mt.btn_cash.PerformClick()
+        mt.btn_exact.PerformClick()
+        complete()
+        Assert.StartsWith("Cash=10.00", CStr(last_transaction()("transaction_payment_type")))
+    End Sub
+
+    <Fact>
+    Public Sub Reject_returns_to_the_sale_with_a_fresh_payment_screen()
+        sell("1010")
+        pay()
+        mt.btn_cash.PerformClick()
+        mt.btn_exact.PerformClick()
+        mt.btn_reject.PerformClick()
+        Assert.True(mt.IsDisposed)
+        Assert.Null(last_transaction())
+        Assert.Equal(1, terminal_screen.checkout.Rows.Count)
+        Assert.NotSame(mt, DalvoRia.My.MyProject.Forms.MultiTender)
+    End Sub
+
+    <Fact>
+    Public Sub Receipt_choice_follows_the_receipt_type_setting()
+        Using d As New ReceiptSelectionDialog
+            Assert.Equal(ReceiptSelectionDialog.ReceiptType.Receipt_Slip, d.ShowReceiptDialog(0))
+            Assert.Equal(ReceiptSelectionDialog.ReceiptType.Receipt_A4, d.ShowReceiptDialog(1))
+            Assert.Equal(ReceiptSelectionDialog.ReceiptType.Invalid_Type, d.ShowReceiptDialog(9))
+            d.EmailDisable = True
+            Assert.Equal(ReceiptSelectionDialog.ReceiptType.Receipt_A4, d.ShowReceiptDialog(4))
+        End Using
+        ' Several types: asked on the owner's thread, from a worker
+        Dim owner As New Form
+        owner.Show()
+        Dim dialog As New ReceiptSelectionDialog With {.Owner = owner}
+        Dim result As ReceiptSelectionDialog.ReceiptType
+        Dim answer As New Timer With {.Interval = 100}
+        AddHandler answer.Tick, Sub()
+                                    If Not dialog.Visible Then Exit Sub
+                                    answer.Stop()
+                                    dialog.txt_email.Text = "ann@example.com"
+                                    dialog.btn_email.PerformClick()
+                                End Sub
+        answer.Start()
+        Dim worker As New Threading.Thread(Sub() result = dialog.ShowReceiptDialog(5))
+        worker.Start()
+        pump(Function() Not worker.IsAlive)
+        answer.Dispose()
+        Assert.Equal(ReceiptSelectionDialog.ReceiptType.Receipt_Email, result)
+        Assert.Equal("ann@example.com", dialog.EmailAddress)
+        dialog.Dispose()
+        owner.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Chip_and_pin_settings_refuse_enabling_without_slip_printer_then_save()
+        Using f As New chip_pin_settings
+            f.Show()
+            f.check_enable.Checked = True
+            f.txt_ip.Text = "127.0.0.1"
+            f.btn_save.PerformClick()
+            Assert.Contains(closer.Texts, Function(x) x.StartsWith("A slip receipt printer must be installed"))
+            Assert.False(CBool(query("settings.mdb", "SELECT eft_enable FROM eft_settings").Rows(0)(0)))
+            terminal_screen.ds.Tables("settings").Rows(0)("rs232_enable") = True
+            f.check_enable.Checked = True
+            f.btn_save.PerformClick()
+        End Using
+        Dim row = query("settings.mdb", "SELECT * FROM eft_settings").Rows(0)
+        Assert.True(CBool(row("eft_enable")))
+        Assert.Equal("127.0.0.1", row("terminal_ip"))
+    End Sub
+
+    <Fact>
+    Public Sub Receipt_type_and_margins_form()
+        Using f As New receipt_type_selector With {.ReceiptTypeNumeric = 0}
+            f.Show()
+            f.check_a4.Checked = True
+            f.check_email.Checked = True
+            f.txt_left.Text = "12.5"
+            f.btn_save.PerformClick()
+            Assert.Equal(5, f.ReceiptTypeNumeric)
+        End Using
+        Assert.Equal(125, CInt(DalvoRia.My.Settings.accounts_margin_left))
+    End Sub
+End Class
