@@ -8,7 +8,7 @@ Public Class AdminTests
     Implements IDisposable
 
     Private ReadOnly folder As New InstallFolder
-    Private ReadOnly closer As New MsgBoxCloser
+    Private ReadOnly closer As New MsgBoxCloser With {.Echo = True}
     Private ReadOnly inputs As New InputBoxAnswerer
     Private ReadOnly admin As admin_screen
 

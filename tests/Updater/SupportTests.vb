@@ -1,5 +1,6 @@
 ' support_utils (log mail, remote support), pos_explorer (OPOS devices) and the two share programs.
 Public Class SupportTests
+    Inherits UpdaterKit
 
     Private Const SharesKey As String = "SYSTEM\CurrentControlSet\Services\LanmanServer\Shares"
 

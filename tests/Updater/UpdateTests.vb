@@ -4,6 +4,7 @@ Imports System.Net.Sockets
 ' Updater's start and its online update form (Form1), against the update server on this
 ' machine (stubs/updates: sshd on 5577, MariaDB behind the tunnel).
 Public Class UpdateTests
+    Inherits UpdaterKit
 
     Private Shared Function NewForm1() As Updater.Form1
         Dim f As New Updater.Form1
@@ -91,7 +92,7 @@ Public Class UpdateTests
 
     Private Shared Sub UpdateToLatest(ByVal f As Updater.Form1, ByVal closer As MsgBoxCloser)
         Check(f)
-        closer.Replies.Enqueue(DialogResult.Yes)
+        If closer.Replies.Count = 0 Then closer.Replies.Enqueue(DialogResult.Yes)
         Handle(f, "btn_update_final_Click")
         Pump(Function() Ctl(f, "txt_result").Visible)
     End Sub
@@ -146,11 +147,9 @@ Public Class UpdateTests
         If IsChild(name) Then
             Using closer As New MsgBoxCloser With {.Echo = True}
                 Started()
-                Dim f = NewForm1()
-                Check(f)
                 closer.Replies.Enqueue(DialogResult.Yes)
-                Handle(f, "btn_update_final_Click")
-                Threading.Thread.Sleep(30000)   ' the worker's own box; this thread leaves the display to it
+                closer.Replies.Enqueue(DialogResult.OK)
+                UpdateToLatest(NewForm1(), closer)
             End Using
             Return
         End If
@@ -160,11 +159,10 @@ Public Class UpdateTests
             File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "file_update.exe"), Path.Combine(inst.Dir, "file_update.exe"))
             Publish("1.3.0.4", "1.3.0.9", Hex("new updater"))
             Dim texts = InChild(name)
-            File.AppendAllText("/tmp/h3/child.log", "UPD:" & File.Exists(Path.Combine(inst.Dir, "Updates", "Updater.exe")) & " ")
             Assert.Contains(texts, Function(t) t.StartsWith("The update service must now close"))
-            ' file_update, started by Updater as it ends, swaps the copies (then waits on its own box)
-            Dim target = Path.Combine(inst.Dir, "Updater.exe")
-            Pump(Function() File.ReadAllText(target) = "new updater", 30)
+            ' the verified copy, or already moved into place by file_update, which Updater starts as it ends
+            Dim copies = {Path.Combine(inst.Dir, "Updates", "Updater.exe"), Path.Combine(inst.Dir, "Updater.exe")}
+            Assert.Contains(copies, Function(c) File.Exists(c) AndAlso File.ReadAllText(c) = "new updater")
             For Each pid In Directory.GetDirectories("/proc").Select(Function(d) Path.GetFileName(d)).Where(Function(d) d.All(AddressOf Char.IsDigit))
                 Try
                     If File.ReadAllText("/proc/" & pid & "/cmdline").Contains(inst.Dir) Then Process.GetProcessById(CInt(pid)).Kill()

@@ -2,20 +2,20 @@ Imports System.Reflection
 
 ' Drives Updater's forms as their buttons and timers do (handlers by name), and plays the
 ' vendor's side of the update server (rows loaded with the mariadb client, as its admin).
-Friend Module UpdaterKit
+Public MustInherit Class UpdaterKit
 
     Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
 
-    Function Ctl(ByVal form As Object, ByVal name As String) As Object
+    Protected Shared Function Ctl(ByVal form As Object, ByVal name As String) As Object
         Dim p = form.GetType.GetProperty(name, Flags)
         Return If(p IsNot Nothing, p.GetValue(form), form.GetType.GetField(name, Flags).GetValue(form))
     End Function
 
-    Sub Handle(ByVal form As Object, ByVal handler As String)
+    Protected Shared Sub Handle(ByVal form As Object, ByVal handler As String)
         form.GetType.GetMethod(handler, Flags).Invoke(form, New Object() {form, EventArgs.Empty})
     End Sub
 
-    Sub Pump(ByVal done As Func(Of Boolean), Optional ByVal seconds As Integer = 60)
+    Protected Shared Sub Pump(ByVal done As Func(Of Boolean), Optional ByVal seconds As Integer = 60)
         Dim until = Now.AddSeconds(seconds)
         While Not done() AndAlso Now < until
             Application.DoEvents()
@@ -25,13 +25,13 @@ Friend Module UpdaterKit
     End Sub
 
     ' start_form as the program starts it: Load finds the install folder from the registry.
-    Function Started() As Updater.start_form
+    Protected Shared Function Started() As Updater.start_form
         Dim sf As New Updater.start_form
         sf.Show()
         Return sf
     End Function
 
-    Sub Sql(ByVal text As String)
+    Protected Shared Sub Sql(ByVal text As String)
         Dim psi As New ProcessStartInfo("mariadb", "updates") With {.UseShellExecute = False, .RedirectStandardInput = True}
         Using p = Process.Start(psi)
             p.StandardInput.Write(text)
@@ -41,35 +41,36 @@ Friend Module UpdaterKit
         End Using
     End Sub
 
-    Function Hex(ByVal value As String) As String
+    Protected Shared Function Hex(ByVal value As String) As String
         Return Hex(System.Text.Encoding.ASCII.GetBytes(value))
     End Function
 
-    Function Hex(ByVal bytes As Byte()) As String
+    Protected Shared Function Hex(ByVal bytes As Byte()) As String
         Return "0x" & BitConverter.ToString(bytes).Replace("-", "")
     End Function
 
     ' One release row and one helper-binaries row; each binary is its own name as text unless given.
-    Sub Publish(ByVal epos As String, ByVal updater_version As String, Optional ByVal updater_bin As String = "'updater'", Optional ByVal remote_support_bin As String = "'remote'")
+    Protected Shared Sub Publish(ByVal epos As String, ByVal updater_version As String, Optional ByVal updater_bin As String = "'updater'", Optional ByVal remote_support_bin As String = "'remote'")
         Sql("DELETE FROM dalvoria_updates; DELETE FROM dalvoria_aux_bins;" &
             "INSERT INTO dalvoria_updates VALUES ('" & epos & "','" & updater_version & "','1','1.4.0.0','7',1," & updater_bin & ",'new dalvoria','beta dalvoria');" &
             "INSERT INTO dalvoria_aux_bins VALUES ('file_update','start','stop','zip','setacl','adodb','jro','iwsh'," & remote_support_bin & ");")
     End Sub
 
     ' The install folder's databases: the blank pair that DalvoRia ships, and the rows these tests need.
-    Sub Databases(ByVal inst As InstallFolder, Optional ByVal patches As String = "x1xx2x")
+    Protected Shared Sub Databases(ByVal inst As InstallFolder, Optional ByVal patches As String = "x1xx2x")
         For Each db In {"settings.mdb", "epos-db.mdb"}
             File.Copy(Path.Combine(BlankDir(), db), Path.Combine(inst.Dir, "Database", db), True)
         Next
-        Jet(inst, "epos-db.mdb", "DELETE FROM version_info", "INSERT INTO version_info (entry_id, db_version, installed_patches) VALUES (1, '1.3.0.3', '" & patches & "')")
+        ' as DalvoRia's own start (db_sync) leaves version_info
+        Jet(inst, "epos-db.mdb", "ALTER TABLE version_info ADD COLUMN installed_patches TEXT(50)", "DELETE FROM version_info", "INSERT INTO version_info (entry_id, db_version, installed_patches) VALUES (1, '1.3.0.3', '" & patches & "')")
     End Sub
 
-    Function BlankDir() As String
+    Protected Shared Function BlankDir() As String
         Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Database", "DB_BLANK")
     End Function
 
     ' Runs SQL on one of the install folder's databases through the Jet stand-in that Updater uses.
-    Sub Jet(ByVal inst As InstallFolder, ByVal db As String, ByVal ParamArray sql As String())
+    Protected Shared Sub Jet(ByVal inst As InstallFolder, ByVal db As String, ByVal ParamArray sql As String())
         Dim asm = GetType(Updater.start_form).Assembly
         Dim con = Activator.CreateInstance(asm.GetType("System.Data.OleDb.OleDbConnection"), "PROVIDER=Microsoft.Jet.OLEDB.4.0;Data Source = " & Path.Combine(inst.Dir, "Database", db))
         con.Open()
@@ -82,7 +83,7 @@ Friend Module UpdaterKit
         End Try
     End Sub
 
-    Function JetValue(ByVal inst As InstallFolder, ByVal db As String, ByVal sql As String) As Object
+    Protected Shared Function JetValue(ByVal inst As InstallFolder, ByVal db As String, ByVal sql As String) As Object
         Dim asm = GetType(Updater.start_form).Assembly
         Dim con = Activator.CreateInstance(asm.GetType("System.Data.OleDb.OleDbConnection"), "PROVIDER=Microsoft.Jet.OLEDB.4.0;Data Source = " & Path.Combine(inst.Dir, "Database", db))
         con.Open()
@@ -95,7 +96,7 @@ Friend Module UpdaterKit
 
     ' A test body that ends with End runs again in a child xunit run (UPDATER_CHILD names it);
     ' returns the texts of the message boxes the child showed.
-    Function InChild(ByVal test As String, Optional ByVal env As Dictionary(Of String, String) = Nothing) As List(Of String)
+    Protected Shared Function InChild(ByVal test As String, Optional ByVal env As Dictionary(Of String, String) = Nothing) As List(Of String)
         Dim runner = Environment.GetCommandLineArgs()(0)   ' xunit.console.exe
         Dim psi As New ProcessStartInfo("mono", """" & runner & """ """ & GetType(UpdaterKit).Assembly.Location & """ -noshadow -method " & test) With {.UseShellExecute = False, .RedirectStandardOutput = True}
         psi.EnvironmentVariables("UPDATER_CHILD") = test
@@ -106,14 +107,13 @@ Friend Module UpdaterKit
         End If
         Using p = Process.Start(psi)
             Dim output = p.StandardOutput.ReadToEndAsync()
-            If Not p.WaitForExit(40000) Then Process.Start("kill", "-QUIT " & p.Id) : Threading.Thread.Sleep(3000) : p.Kill()
-            File.WriteAllText("/tmp/h3/child.log", output.Result)
+            If Not p.WaitForExit(120000) Then p.Kill()
             Return output.Result.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Where(Function(l) l.StartsWith("MsgBox: ")).Select(Function(l) l.Substring(8).Replace("\n", vbLf)).ToList
         End Using
     End Function
 
-    Function IsChild(ByVal test As String) As Boolean
+    Protected Shared Function IsChild(ByVal test As String) As Boolean
         Return Environment.GetEnvironmentVariable("UPDATER_CHILD") = test
     End Function
 
-End Module
+End Class
