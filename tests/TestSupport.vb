@@ -54,7 +54,7 @@ Public Class MsgBoxCloser
         Else
             Dim buttons = CType(box_type.GetField("buttons", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box), Button())
             Dim def = CInt(box_type.GetField("msgbox_default", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)) \ 256
-            box.DialogResult = buttons(def).DialogResult
+            buttons(def).PerformClick()   ' Mono's box buttons close it in their Click handlers
         End If
     End Sub
 

@@ -400,7 +400,7 @@ Public Class admin_screen
     ''' Passwords are stored Base64 encoded, as the login check compares them.
     ''' </summary>
     Private Sub btn_set_password_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_set_password.Click
-        If IsNothing(grid_users.CurrentRow) OrElse IsNothing(grid_users.CurrentRow.DataBoundItem) Then Exit Sub
+        If IsNothing(grid_users.CurrentRow) OrElse Not TypeOf grid_users.CurrentRow.DataBoundItem Is DataRowView Then Exit Sub
         Dim crypt As New GeneralFunctions.CryptBase64
         CType(grid_users.CurrentRow.DataBoundItem, DataRowView).Row("user_password") = If(txt_user_password.Text = "", "", crypt.EncodeString(txt_user_password.Text))
         txt_user_password.Clear()

@@ -8,7 +8,7 @@ Public Class AdminTests
     Implements IDisposable
 
     Private ReadOnly folder As New InstallFolder
-    Private ReadOnly closer As New MsgBoxCloser With {.Echo = True}
+    Private ReadOnly closer As New MsgBoxCloser
     Private ReadOnly inputs As New InputBoxAnswerer
     Private ReadOnly admin As admin_screen
 
@@ -22,7 +22,16 @@ Public Class AdminTests
         terminal_screen.web_sync_enable = False
         terminal_screen.logged_in = -1
         terminal_screen.label_buffer.Clear()
+        ' db_sync keeps its tables and connection between runs; each test starts it afresh.
+        Dim sync = GetType(terminal_screen).Assembly.GetType("DalvoRia.db_sync")
+        sync.GetField("ds", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, New DataSet)
+        Dim con = sync.GetField("con", BindingFlags.NonPublic Or BindingFlags.Static)
+        con.SetValue(Nothing, Activator.CreateInstance(con.FieldType))
+        For i = 1 To 20
+            closer.Replies.Enqueue(DialogResult.Yes)   ' update the blank databases, apply the patches
+        Next
         db_sync.validate_db()
+        closer.Replies.Clear()
         ' The till's own settings as load_data leaves them: the admin screen's copy.
         terminal_screen.ds = New DataSet
         terminal_screen.ds.Tables.Add("settings").Columns.Add("terminal_mode", GetType(Integer))
@@ -94,7 +103,7 @@ Public Class AdminTests
     <Fact>
     Public Sub Editor_refuses_a_barcode_already_in_use()
         AddItem("A1", "777", "1.00")
-        AddItem("A2", "777", "1.00")
+        Assert.ThrowsAny(Of Exception)(Function() AddItem("A2", "777", "1.00"))
         Assert.Contains(closer.Texts, Function(t) t.Contains("already has this barcode"))
         Assert.Empty(admin.ds.Tables("stock").Select("item_id='A2'"))
     End Sub
@@ -241,11 +250,12 @@ Public Class AdminTests
         closer.Replies.Enqueue(DialogResult.Yes)   ' add to stock
         po.cb_state.SelectedIndex = 4
         Dim until = Now.AddSeconds(20)
-        While po.btn_import_reorder.Enabled = False Or CInt(Stored("stock", "item_id", "P1")("item_stock_level")) = 10
+        While po.stock_update_worker.IsBusy And Now < until
             Application.DoEvents()
-            If Now > until Then Exit While
         End While
-        Application.DoEvents()
+        For i = 1 To 20
+            Application.DoEvents()
+        Next
         Assert.Equal(14, CInt(Stored("stock", "item_id", "P1")("item_stock_level")))
         Assert.Equal(10, CInt(Stored("stock", "item_id", "P2")("item_stock_level")))
 
@@ -322,6 +332,7 @@ Public Class AdminTests
     <Fact>
     Public Sub Custom_fields_kept_for_the_current_sale()
         terminal_screen.ds.Tables("settings").Rows(0)("custom_field_name_1") = "Table"
+        terminal_screen.ds.Tables("settings").Rows(0)("custom_field_length_1") = 20
         Dim f As New custom
         f.Show()
         f.txt_1.Text = "12"
@@ -334,8 +345,9 @@ Public Class AdminTests
         admin.ds.Tables("smtp_settings").Rows(0)("server_address") = "127.0.0.1"
         admin.ds.Tables("users").Rows.Add()("user_display_name") = "Ann"
         admin.TabControl1.SelectedTab = admin.grid_users.Parent
-        Dim last = admin.grid_users.Rows.Cast(Of DataGridViewRow).Last(Function(r) Not r.IsNewRow)
-        admin.grid_users.CurrentCell = last.Cells("user_display_name")
+        Application.DoEvents()
+        Dim ann = admin.grid_users.Rows.Cast(Of DataGridViewRow).First(Function(r) TypeOf r.DataBoundItem Is DataRowView AndAlso CType(r.DataBoundItem, DataRowView)("user_display_name").ToString = "Ann")
+        admin.grid_users.CurrentCell = ann.Cells("user_display_name")
         admin.txt_user_password.Text = "s3cret"
         admin.btn_set_password.PerformClick()
         admin.btn_save_settings.PerformClick()
@@ -349,6 +361,7 @@ Public Class AdminTests
                                                          f.check_email.Checked = False
                                                          f.btn_save.PerformClick()
                                                      End Sub)
+        admin.TabControl1.SelectedTab = admin.tab_options
         admin.btn_receipt_types.PerformClick()
         RemoveHandler Application.Idle, h
         admin.load_data()

@@ -12,7 +12,7 @@ Public Class ReportsTests
     Private ReadOnly day As Date = Date.Today
 
     Public Sub New()
-        Till.Install(folder)
+        Till.Install(folder, closer)
         Till.Sql("S", "UPDATE settings SET till_vat_inclusive = 1, tax_label = 'VAT', custom_pay_name_1 = '-1', custom_field_name_1 = '-1', custom_field_name_2 = '-1', custom_field_name_3 = '-1', rs232_enable = 1, opos_printer_enable = 1, opos_printer_id = '-1', autocut_enable = 0")
         Till.Sql("E", "INSERT INTO departments (department_id, department_name) VALUES (1, 'Food'), (2, 'Drink')")
         Till.Sql("E", "INSERT INTO suppliers (supplier_id, supplier_name) VALUES (1, 'Acme')")
@@ -218,7 +218,7 @@ End Class
 Friend Module Till
     Private ReadOnly asm As Assembly = GetType(terminal_screen).Assembly
 
-    Public Sub Install(ByVal folder As InstallFolder)
+    Public Sub Install(ByVal folder As InstallFolder, ByVal closer As MsgBoxCloser)
         Dim blank As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Database", "DB_BLANK")
         For Each f In {"settings.mdb", "epos-db.mdb"}
             File.Copy(Path.Combine(blank, f), Path.Combine(folder.Dir, "Database", f))
@@ -226,7 +226,11 @@ Friend Module Till
         Next
         terminal_screen.path = folder.Dir
         terminal_screen.web_sync_enable = False
+        For i = 1 To 20
+            closer.Replies.Enqueue(DialogResult.Yes)   ' update the blank databases, apply the patches
+        Next
         db_sync.validate_db()
+        closer.Replies.Clear()
     End Sub
 
     ' SQL on settings.mdb ("S") or epos-db.mdb ("E") with ? values, as the till sends it.

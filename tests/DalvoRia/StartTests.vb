@@ -29,6 +29,7 @@ Public Class StartTests
         terminal_screen.checkout = New DataTable
         terminal_screen.ds = New DataSet
         GetType(db_sync).GetField("ds", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, New DataSet)
+        GetType(db_sync).GetField("is_client", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, False)
         popup_key = Nothing
         Using t As New Threading.Timer(AddressOf cancel_popup, Nothing, 200, 200)
             till = DalvoRia.My.MyProject.Forms.terminal_screen
