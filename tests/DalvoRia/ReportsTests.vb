@@ -24,7 +24,12 @@ Public Class ReportsTests
         Sale(day.AddDays(1).AddSeconds(1), "A1|Apple||5|2.40|12.00|20|1|0|", 12D, 0, "Cash=12.00", "Alice")
         Till.Sql("S", "INSERT INTO terminal_float (movement_time, user_id, movement_value, movement_text) VALUES (?, 1, 10, 'Pay in'), (?, 1, -4, 'Pay out')", day.AddHours(9), day.AddHours(9))
         Till.Sql("E", "INSERT INTO users (user_name, user_display_name, user_password, user_level) VALUES ('alice', 'Alice', '', 1)")
+        Till.Sql("E", "INSERT INTO customers (customer_id, customer_acc_number, customer_surname, customer_first_name, customer_business) VALUES (5, 100, 'Smith', 'Jo', 0)")
         Till.Load()
+        terminal_screen.ExtendedConfig = Nothing   ' no ExtendedConfig.xml, as Load leaves it
+        For i = 1 To 50
+            closer.Replies.Enqueue(DialogResult.OK)   ' information boxes
+        Next
         Global.DalvoRia.My.MySettingsProperty.Settings.reports_order_stock = ""
         Global.DalvoRia.My.MySettingsProperty.Settings.reports_order_sales = ""
         r = Global.DalvoRia.My.MyProject.Forms.reports
@@ -109,6 +114,8 @@ Public Class ReportsTests
     Public Sub Totals_receipt_printed_with_pay_ins_counted_once()
         Dim dir = Directory.CreateDirectory(Path.Combine(folder.Dir, "pos")).FullName
         Environment.SetEnvironmentVariable("POS_STUB_DIR", dir)
+        Till.Sql("S", "UPDATE settings SET opos_printer_id = ?", "POS Stand-inReceipt Printer" & Path.Combine(dir, "printer.txt"))
+        Till.Load()
         OPOS.start_opos()
         r.till_date_to.Value = day.AddHours(23)
         r.btn_till.PerformClick()
@@ -191,7 +198,6 @@ Public Class ReportsTests
 
     <Fact>
     Public Sub Account_balances_show_each_accounts_last_balance()
-        Till.Sql("E", "INSERT INTO customers (customer_id, customer_acc_number, customer_surname, customer_first_name, customer_business) VALUES (5, 100, 'Smith', 'Jo', 0)")
         Till.Sql("E", "INSERT INTO accounts (transaction_value, transaction_time, customer_acc_number, customer_balance) VALUES (10, ?, 100, 10), (15, ?, 100, 25)", day, day)
         Tab(4)
         r.btn_account_balance.PerformClick()
@@ -218,23 +224,41 @@ End Class
 Friend Module Till
     Private ReadOnly asm As Assembly = GetType(terminal_screen).Assembly
 
+    Private migrated As String
+
+    ' The blank pair migrated by db_sync once per run (its module state is reset first, as at a
+    ' program start), then copied into each test's folder.
     Public Sub Install(ByVal folder As InstallFolder, ByVal closer As MsgBoxCloser)
         Dim blank As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Database", "DB_BLANK")
+        Dim from As String = If(migrated, blank)
         For Each f In {"settings.mdb", "epos-db.mdb"}
-            File.Copy(Path.Combine(blank, f), Path.Combine(folder.Dir, "Database", f))
+            File.Copy(Path.Combine(from, f), Path.Combine(folder.Dir, "Database", f))
             File.Copy(Path.Combine(blank, f), Path.Combine(folder.Dir, "Database", "DB_BLANK", f))
         Next
         terminal_screen.path = folder.Dir
         terminal_screen.web_sync_enable = False
-        For i = 1 To 20
-            closer.Replies.Enqueue(DialogResult.Yes)   ' update the blank databases, apply the patches
-        Next
-        db_sync.validate_db()
-        closer.Replies.Clear()
+        If migrated Is Nothing Then
+            Dim sync As Type = asm.GetType("DalvoRia.db_sync")
+            sync.GetField("con", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing).Close()
+            sync.GetField("ds", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, New DataSet)
+            For i = 1 To 20
+                closer.Replies.Enqueue(DialogResult.Yes)   ' update the blank databases, apply the patches
+            Next
+            db_sync.validate_db()
+            closer.Replies.Clear()
+            migrated = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, "migrated-" & Process.GetCurrentProcess.Id)).FullName
+            For Each f In {"settings.mdb", "epos-db.mdb"}
+                File.Copy(Path.Combine(folder.Dir, "Database", f), Path.Combine(migrated, f), True)
+            Next
+        End If
     End Sub
 
     ' SQL on settings.mdb ("S") or epos-db.mdb ("E") with ? values, as the till sends it.
     Public Sub Sql(ByVal db As String, ByVal text As String, ParamArray values() As Object)
+        Scalar(db, text, values)
+    End Sub
+
+    Public Function Scalar(ByVal db As String, ByVal text As String, ParamArray values() As Object) As Object
         Dim con As Object = Activator.CreateInstance(asm.GetType("System.Data.OleDb.OleDbConnection"), "PROVIDER=Microsoft.Jet.OLEDB.4.0;Data Source = " & terminal_screen.path & If(db = "S", "\Database\settings.mdb", "\Database\epos-db.mdb"))
         Dim cmd As Object = Activator.CreateInstance(asm.GetType("System.Data.OleDb.OleDbCommand"), text, con)
         For Each v In values
@@ -242,11 +266,11 @@ Friend Module Till
         Next
         con.Open()
         Try
-            cmd.ExecuteNonQuery()
+            Return cmd.ExecuteScalar()
         Finally
             con.Close()
         End Try
-    End Sub
+    End Function
 
     Public Sub Stock(ByVal id As String, ByVal name As String, ByVal dept As Integer, ByVal level As Integer, ByVal reorder As Integer, ByVal high As Integer, ByVal box As Integer, ByVal cost As Decimal, ByVal retail As Decimal, ByVal warehouse As Integer)
         Sql("E", "INSERT INTO stock (item_id, item_description, item_department, item_supplier, item_stock_level, item_reorder, item_high_level, item_box_code, item_box_quantity, item_cost_incvat, item_retail, storage_level, track_level, item_supplier_code, item_barcode, item_tax_rate, item_promo_type, item_promo_discount, item_udkey) VALUES (?, ?, ?, 1, ?, ?, ?, ?, ?, ?, ?, ?, 1, '-1', '', 20, 0, 0, '-1')",

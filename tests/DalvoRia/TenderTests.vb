@@ -28,8 +28,8 @@ Public Class TenderTests
         End Using
         exec("settings.mdb", "UPDATE settings SET till_vat_inclusive = True, login_timeout = 0")
         terminal_screen.ds.Tables("settings").Rows(0)("till_vat_inclusive") = True
-        exec("epos-db.mdb", "INSERT INTO stock (item_id, item_barcode, item_description, item_cost_incvat, item_retail, item_tax_rate, item_stock_level, item_promo_type, item_promo_quantity, item_promo_discount, item_box_code, item_box_quantity, item_box_cost, item_udkey, item_ud_index) VALUES ('T10', '1010', 'Ten', 4, 10, 20, 10, 0, 0, 0, '', 0, 0, '-1', 0)")
-        exec("epos-db.mdb", "INSERT INTO stock (item_id, item_barcode, item_description, item_cost_incvat, item_retail, item_tax_rate, item_stock_level, item_promo_type, item_promo_quantity, item_promo_discount, item_box_code, item_box_quantity, item_box_cost, item_udkey, item_ud_index) VALUES ('T40', '1040', 'Forty', 20, 40, 20, 10, 0, 0, 0, '', 0, 0, '-1', 0)")
+        add_stock("T10", 4, 10)
+        add_stock("T40", 20, 40)
         terminal_screen.reload_stock_data()
     End Sub
 
@@ -137,6 +137,11 @@ Public Class TenderTests
     Private Function float_value() As Decimal
         Return CDec(query("settings.mdb", "SELECT float_value FROM settings").Rows(0)(0))
     End Function
+
+    ' A stock row as an updated database holds it (-1 in the columns the updates add); barcode = "10" & price.
+    Private Sub add_stock(ByVal id As String, ByVal cost As Decimal, ByVal retail As Decimal)
+        exec("epos-db.mdb", "INSERT INTO stock (item_id, item_barcode, item_description, item_cost_incvat, item_retail, item_tax_rate, item_stock_level, item_promo_type, item_promo_quantity, item_promo_discount, item_box_code, item_box_quantity, item_box_cost, item_udkey, item_ud_index, item_supplier_code, price_half, price_double, item_department, item_promo_group, max_units_per_sale, track_level, required_age, refund_auth, text_note, storage_level) VALUES ('" & id & "', '10" & retail & "', '" & id & "', " & cost & ", " & retail & ", 20, 10, 0, 0, 0, '', 0, 0, '-1', 0, '-1', -1, -1, -1, -1, -1, True, -1, False, False, 0)")
+    End Sub
 
     Private Sub add_customer(ByVal number As Integer, ByVal limit As Decimal, ByVal blocked As Boolean)
         exec("epos-db.mdb", "INSERT INTO customers (customer_acc_number, customer_first_name, customer_surname, customer_business, customer_business_name, customer_credit_limit, customer_blocked, charge_type, customer_discount, customer_discount_break) VALUES (" & number & ", 'Ann', 'Smith', False, '', " & limit & ", " & blocked & ", 0, 0, 0)")
@@ -276,6 +281,7 @@ Public Class TenderTests
     <Fact>
     Public Sub Account_payment_credits_the_customers_account()
         add_customer(1001, 0, False)
+        till.btn_sale_mode.Enabled = True
         For i = 1 To 3
             till.btn_sale_mode.PerformClick()
         Next
@@ -297,6 +303,7 @@ Public Class TenderTests
 
     <Fact>
     Public Sub Refund_pays_out_negative_cash()
+        till.btn_sale_mode.Enabled = True
         till.btn_sale_mode.PerformClick()
         Assert.Equal("Return", till.lab_mode.Text)
         sell("1010")

@@ -50,7 +50,13 @@ Public Class TillTests
                                            For Each f In Application.OpenForms.OfType(Of T).ToList
                                                If f.Visible AndAlso f.IsHandleCreated Then
                                                    done = True
-                                                   f.BeginInvoke(New MethodInvoker(Sub() act(f)))
+                                                   f.BeginInvoke(New MethodInvoker(Sub()
+                                                                                       Try
+                                                                                           act(f)
+                                                                                       Catch ex As Exception
+                                                                                           Console.WriteLine("on_form: " & ex.ToString)   ' shows why a dialog stays open
+                                                                                       End Try
+                                                                                   End Sub))
                                                    Exit For
                                                End If
                                            Next
@@ -97,7 +103,7 @@ Public Class TillTests
         For Each c As DataColumn In r.Table.Columns
             If c.AutoIncrement Then Continue For
             Try
-                If c.DataType Is GetType(String) Then
+                If c.DataType Is GetType(String) Or c.DataType Is GetType(Object) Then
                     r(c) = "-1"
                 ElseIf c.DataType Is GetType(Boolean) Then
                     r(c) = False

@@ -50,7 +50,7 @@ Public Class SupportTests
             Jet(inst, "settings.mdb", "UPDATE settings SET business_name = 'Corner Shop'")
             File.WriteAllText(Path.Combine(inst.Dir, "Logs", "syslog.txt"), "till started")
             Dim sink = Path.Combine(If(Environment.GetEnvironmentVariable("SMTP_SINK_DIR"), "/tmp/smtp-sink"), "new")
-            Dim before = Directory.GetFiles(sink).Length
+            Dim before = If(Directory.Exists(sink), Directory.GetFiles(sink).Length, 0)
             Started()
             Dim f As New Updater.support_utils
             f.Show()
@@ -112,7 +112,7 @@ Public Class SupportTests
                 Assert.StartsWith("Yes (", lv.Items(0).SubItems(3).Text)
                 closer.Texts.Clear()
                 Handle(f, "btn_test_selected_Click")
-                Pump(Function() closer.Texts.Count > 0)
+                Pump(Function() closer.Texts.Count > 0 AndAlso Not CType(Ctl(f, "TestWorker"), ComponentModel.BackgroundWorker).IsBusy)
                 Assert.Contains("tested successfully", closer.Texts(0))
                 lv.Items(0).Selected = False
             Next
