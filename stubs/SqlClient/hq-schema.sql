@@ -27,26 +27,26 @@ CREATE TABLE Satellite1UDSettings (ud_set_id smallint, ud_set_name nvarchar(40),
 
 CREATE TABLE Satellite1Customers (customer_id int, customer_acc_number int, customer_surname nvarchar(50), customer_first_name nvarchar(50),
   customer_business_name nvarchar(50), customer_address nvarchar(255), customer_telephone nvarchar(50), customer_mobile nvarchar(50),
-  customer_email nvarchar(50), customer_comments nvarchar(max), customer_business bit, customer_credit_limit money, customer_invoice_prefix nvarchar(10),
-  customer_blocked bit, customer_discount real, customer_discount_break money, charge_type smallint, customer_terms nvarchar(max));
+  customer_email nvarchar(50), customer_comments nvarchar(4000), customer_business bit, customer_credit_limit money, customer_invoice_prefix nvarchar(10),
+  customer_blocked bit, customer_discount real, customer_discount_break money, charge_type smallint, customer_terms nvarchar(4000));
 
 CREATE TABLE Satellite1Accounts (transaction_id int, transaction_value money, transaction_time datetime, transaction_type nvarchar(20),
-  transaction_items nvarchar(max), customer_acc_number int, customer_balance money, invoice_number int, transaction_discount real,
+  transaction_items nvarchar(4000), customer_acc_number int, customer_balance money, invoice_number int, transaction_discount real,
   transaction_charge real, transaction_text nvarchar(255), transaction_discount_value money, transaction_charge_value money,
   transaction_payment_type nvarchar(100), transaction_vat_value money, transaction_pos_id int);
 
 CREATE TABLE Satellite1Suppliers (supplier_id int, supplier_name nvarchar(50), supplier_address nvarchar(255), supplier_postcode nvarchar(20),
-  supplier_telephone nvarchar(50), supplier_fax nvarchar(50), supplier_notes nvarchar(max), supplier_email nvarchar(50), supplier_contact nvarchar(50),
+  supplier_telephone nvarchar(50), supplier_fax nvarchar(50), supplier_notes nvarchar(4000), supplier_email nvarchar(50), supplier_contact nvarchar(50),
   supplier_website nvarchar(50), supplier_ref nvarchar(50), supplier_orders_email nvarchar(80), supplier_orders_template nvarchar(100),
-  supplier_terms nvarchar(max));
+  supplier_terms nvarchar(4000));
 
 CREATE TABLE Satellite1Departments (department_id int, department_name nvarchar(50));
 
 CREATE TABLE Satellite1Users (user_id int, user_name nvarchar(50), user_password nvarchar(50), user_display_name nvarchar(50), user_level smallint,
-  part_save_xml nvarchar(max), login_terminal_id smallint, user_allow_accounts bit, user_allow_reports bit);
+  part_save_xml nvarchar(4000), login_terminal_id smallint, user_allow_accounts bit, user_allow_reports bit);
 
 CREATE TABLE Satellite1Transactions (transaction_id int, transaction_time datetime, transaction_station smallint, transaction_user nvarchar(50),
   transaction_customer int, transaction_vat money, transaction_nonvat money, transaction_vat_value money, transaction_charge real,
-  transaction_charge_value money, transaction_discount real, transaction_discount_value money, transaction_items nvarchar(max),
+  transaction_charge_value money, transaction_discount real, transaction_discount_value money, transaction_items nvarchar(4000),
   transaction_payment_type nvarchar(100), transaction_cost money, transaction_profit money, transaction_custom_1 nvarchar(255),
   transaction_custom_2 nvarchar(255), transaction_custom_3 nvarchar(255));

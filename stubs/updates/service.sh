@@ -21,7 +21,7 @@ updates_service_start() {
     ls /etc/ssh/ssh_host_*_key >/dev/null 2>&1 || ssh-keygen -A >/dev/null
     [ -f /run/updates-sshd.pid ] && kill -0 "$(cat /run/updates-sshd.pid)" 2>/dev/null ||
         /usr/sbin/sshd -f "$UPDATES_DIR/sshd_config"
-    mkdir -p "${SMTP_SINK_DIR:-/tmp/smtp-sink}"
+    mkdir -p "${SMTP_SINK_DIR:-/tmp/smtp-sink}"/{tmp,new,cur}
     if ! { [ -f /run/smtp-sink.pid ] && kill -0 "$(cat /run/smtp-sink.pid)" 2>/dev/null; }; then
         /usr/bin/python3 -m aiosmtpd -n -l 127.0.0.1:25 -c aiosmtpd.handlers.Mailbox "${SMTP_SINK_DIR:-/tmp/smtp-sink}" >/dev/null 2>&1 &
         echo $! > /run/smtp-sink.pid

@@ -11,12 +11,11 @@ Public Class SyncTests
     Private ReadOnly folder As New InstallFolder
     Private ReadOnly closer As New MsgBoxCloser
     Private ReadOnly ws As WebSync
-    Private ReadOnly hq As String
+    Private ReadOnly hq_dir As String
 
     Public Sub New()
         Till.Install(folder, closer)
         Till.Sql("S", "UPDATE settings SET allow_negative_levels = 0, server_ip = '127.0.0.1'")
-        Till.Sql("E", "UPDATE sync_settings SET sync_enable = 1, server_url = '127.0.0.1', db_name = 'eeo_web1', table_name = 'products', primary_field = 'product_id', id_field = 'sku', level_field = 'quantity', price_field = 'price', user_name = 'eeo_web', user_password = 'eeo_web_pw', tax_inclusive = 1, server2_enable = 1, server_url_2 = '127.0.0.1', db_name_2 = 'eeo_web2', table_name_2 = 'products', primary_field_2 = 'product_id', id_field_2 = 'sku', level_field_2 = 'quantity', price_field_2 = 'price', user_name_2 = 'eeo_web', user_password_2 = 'eeo_web_pw', tax_inclusive_2 = 1, ssh_enable = 0, ssh_username = 'WEBSHOP_SSH', ssh_password = 'webshop_ssh_pw', ssh_port = 2222")
         Till.Sql("E", "UPDATE hq_settings SET connection_enable = 1, server_address = '127.0.0.1', network_id = 'N1', network_password = '', site_id = 1")
         Till.Stock("A1", "Apple", 1, 5, 1, 10, -1, 1D, 2.4D, 0)
         Till.Stock("B2", "Beer", 1, 8, 1, 10, -1, 1D, 1.2D, 0)
@@ -26,11 +25,13 @@ Public Class SyncTests
         Web(1, "INSERT INTO products (sku, quantity, price) VALUES ('A1', 3, 1), ('B2', -4, 1)")
         Web(2, "INSERT INTO products (sku, quantity, price) VALUES ('A1', 4, 1), ('C3', 9, 1)")
         ws = New WebSync
+        ws.Initialise()   ' adds the ssh_* columns, as at the first start
+        Till.Sql("E", "UPDATE sync_settings SET sync_enable = 1, server_url = '127.0.0.1', db_name = 'eeo_web1', table_name = 'products', primary_field = 'product_id', id_field = 'sku', level_field = 'quantity', price_field = 'price', user_name = 'eeo_web', user_password = 'eeo_web_pw', tax_inclusive = 1, server2_enable = 1, server_url_2 = '127.0.0.1', db_name_2 = 'eeo_web2', table_name_2 = 'products', primary_field_2 = 'product_id', id_field_2 = 'sku', level_field_2 = 'quantity', price_field_2 = 'price', user_name_2 = 'eeo_web', user_password_2 = 'eeo_web_pw', tax_inclusive_2 = 1, ssh_enable = 0, ssh_username = 'WEBSHOP_SSH', ssh_password = 'webshop_ssh_pw', ssh_port = 2222")
         Assert.True(ws.Initialise(), ws.ErrorText)
 
-        hq = Directory.CreateDirectory(Path.Combine(folder.Dir, "HQ")).FullName
-        Environment.SetEnvironmentVariable("HQ_SQL_DIR", hq)
-        File.WriteAllBytes(Path.Combine(hq, "EE_MS_N1.db"), New Byte() {})
+        hq_dir = Directory.CreateDirectory(Path.Combine(folder.Dir, "HQ")).FullName
+        Environment.SetEnvironmentVariable("HQ_SQL_DIR", hq_dir)
+        File.WriteAllBytes(Path.Combine(hq_dir, "EE_MS_N1.db"), New Byte() {})
         HQ(File.ReadAllText(Path.Combine(Root(), "stubs", "SqlClient", "hq-schema.sql")))
     End Sub
 

@@ -28,6 +28,8 @@ Public Class TenderTests
         End Using
         exec("settings.mdb", "UPDATE settings SET till_vat_inclusive = True, login_timeout = 0")
         terminal_screen.ds.Tables("settings").Rows(0)("till_vat_inclusive") = True
+        ' Until the blank schema makes item_promo_type text (asked of H2): the till compares it with text.
+        exec("epos-db.mdb", "ALTER TABLE stock ALTER COLUMN item_promo_type TEXT(50)")
         add_stock("T10", 4, 10)
         add_stock("T40", 20, 40)
         terminal_screen.reload_stock_data()
@@ -140,7 +142,7 @@ Public Class TenderTests
 
     ' A stock row as an updated database holds it (-1 in the columns the updates add); barcode = "10" & price.
     Private Sub add_stock(ByVal id As String, ByVal cost As Decimal, ByVal retail As Decimal)
-        exec("epos-db.mdb", "INSERT INTO stock (item_id, item_barcode, item_description, item_cost_incvat, item_retail, item_tax_rate, item_stock_level, item_promo_type, item_promo_quantity, item_promo_discount, item_box_code, item_box_quantity, item_box_cost, item_udkey, item_ud_index, item_supplier_code, price_half, price_double, item_department, item_promo_group, max_units_per_sale, track_level, required_age, refund_auth, text_note, storage_level) VALUES ('" & id & "', '10" & retail & "', '" & id & "', " & cost & ", " & retail & ", 20, 10, 0, 0, 0, '', 0, 0, '-1', 0, '-1', -1, -1, -1, -1, -1, True, -1, False, False, 0)")
+        exec("epos-db.mdb", "INSERT INTO stock (item_id, item_barcode, item_description, item_cost_incvat, item_retail, item_tax_rate, item_stock_level, item_promo_type, item_promo_quantity, item_promo_discount, item_box_code, item_box_quantity, item_box_cost, item_udkey, item_ud_index, item_supplier_code, price_half, price_double, item_department, item_promo_group, max_units_per_sale, track_level, required_age, refund_auth, text_note, storage_level) VALUES ('" & id & "', '10" & retail & "', '" & id & "', " & cost & ", " & retail & ", 20, 10, 'None', 0, 0, '', 0, 0, '-1', 0, '-1', -1, -1, -1, -1, -1, True, -1, False, False, 0)")
     End Sub
 
     Private Sub add_customer(ByVal number As Integer, ByVal limit As Decimal, ByVal blocked As Boolean)

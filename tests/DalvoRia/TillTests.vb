@@ -41,15 +41,16 @@ Public Class TillTests
         End Set
     End Property
 
-    ' A timer that acts once on the first visible form of type T (a modal dialog of the till).
-    Private Function on_form(Of T As Form)(ByVal act As Action(Of T)) As Threading.Timer
+    ' A timer that acts on the first visible form of type T (a modal dialog of the till), or on
+    ' every one when again is set.
+    Private Function on_form(Of T As Form)(ByVal act As Action(Of T), Optional ByVal again As Boolean = False) As Threading.Timer
         Dim done As Boolean
         Return New Threading.Timer(Sub(state)
                                        If done Then Exit Sub
                                        Try
                                            For Each f In Application.OpenForms.OfType(Of T).ToList
                                                If f.Visible AndAlso f.IsHandleCreated Then
-                                                   done = True
+                                                   done = Not again
                                                    f.BeginInvoke(New MethodInvoker(Sub()
                                                                                        Try
                                                                                            act(f)
@@ -458,13 +459,19 @@ Public Class TillTests
         unlock()
         add_item("L1", "8888", 2D)
         scan("8888")
-        Dim total As String = Nothing
+        Dim total, fault As String
         Using on_form(Of MultiTender)(Sub(f)
                                           total = f.txt_total.Text
                                           f.Close()
                                       End Sub)
-            fire("btn_complete_Click")
+            Using on_form(Of exception_dialog)(Sub(f)
+                                                   fault = f.ErrorText
+                                                   f.Close()
+                                               End Sub, True)
+                fire("btn_complete_Click")
+            End Using
         End Using
+        Assert.Null(fault)
         Assert.NotNull(total)
         Dim unpriced = line("L1")
         unpriced("retail") = -1
