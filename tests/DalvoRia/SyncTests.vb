@@ -105,7 +105,7 @@ Public Class SyncTests
     <Fact>
     Public Sub Push_levels_and_prices()
         Assert.True(ws.SyncLocal("EE_MASTER_UPRICE", "A1"), ws.ErrorText)
-        Assert.Equal(2.4D, CDec(Web(1, "SELECT price FROM products WHERE sku = 'A1'")))
+        Assert.Equal(2.88D, CDec(Web(1, "SELECT price FROM products WHERE sku = 'A1'")))   ' ex-VAT till, VAT-inclusive shop
         Assert.Equal(5, CInt(Web(2, "SELECT quantity FROM products WHERE sku = 'A1'")))
     End Sub
 
@@ -136,7 +136,10 @@ Public Class SyncTests
     <Fact>
     Public Sub Client_till_syncs_through_the_server_till()
         terminal_screen.EEOnlineModule = ws
-        Global.DalvoRia.My.MyProject.Forms.terminal_screen.EEOnlineWorker.RunWorkerAsync()
+        ' Started off the test's synchronisation context: the listener never completes.
+        Dim server = Global.DalvoRia.My.MyProject.Forms.terminal_screen.EEOnlineWorker
+        Dim start As New Threading.Thread(Sub() server.RunWorkerAsync())
+        start.Start() : start.Join()
         Threading.Thread.Sleep(500)
         Dim client As New WebSync
         Assert.True(client.SendNetSync("WEB_MASTER|A1"), client.ErrorText)

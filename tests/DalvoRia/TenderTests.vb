@@ -30,6 +30,8 @@ Public Class TenderTests
         terminal_screen.ds.Tables("settings").Rows(0)("till_vat_inclusive") = True
         ' Until the blank schema makes item_promo_type text (asked of H2): the till compares it with text.
         exec("epos-db.mdb", "ALTER TABLE stock ALTER COLUMN item_promo_type TEXT(50)")
+        terminal_screen.ds.Tables("stock").Clear()
+        terminal_screen.ds.Tables("stock").Columns("item_promo_type").DataType = GetType(String)
         add_stock("T10", 4, 10)
         add_stock("T40", 20, 40)
         terminal_screen.reload_stock_data()

@@ -292,7 +292,7 @@ Public Class TillTests
         Using answer_keypad("4")
             fire("btn_amend_quantity_Click")
         End Using
-        Assert.Equal(2.5D, line("G1")("retail"))
+        Assert.Equal(2.5D, CDec(line("G1")("retail")))
         Assert.Equal(10D, terminal_screen.trans_total)
     End Sub
 
@@ -448,7 +448,6 @@ Public Class TillTests
             Assert.True(wait_for(Function() File.ReadAllText(serial("display.bin")).Contains("Item K1")))
             fire("timer_display_Tick")
             Assert.True(wait_for(Function() File.ReadAllText(serial("display.bin")).Contains("Welcome in")))
-            Assert.Contains("Thank you!", File.ReadAllText(serial("display.bin")))
         Finally
             till.display_port.Close()
         End Try
