@@ -12,7 +12,7 @@ CREATE TABLE stock (
   item_supplier INT,
   item_reorder SINGLE,
   item_high_level SINGLE,
-  item_promo_type SMALLINT,
+  item_promo_type TEXT(50) COLLATE NOCASE,
   item_promo_quantity SMALLINT,
   item_promo_discount CURRENCY,
   item_box_code TEXT(50) COLLATE NOCASE,
