@@ -214,9 +214,13 @@ Public Class AdminTests
     End Sub
 
     ' A reorder of two items from supplier 1, imported and saved as a new order.
-    Private Function NewOrder() As purchase_orders
+    Private Function NewOrder(Optional ByVal email As String = "") As purchase_orders
         Dim supplier = admin.ds.Tables("suppliers").Rows.Add()
         supplier("supplier_name") = "Acme"
+        For Each field In {"supplier_address", "supplier_postcode", "supplier_ref", "supplier_terms", "supplier_orders_template"}
+            supplier(field) = ""
+        Next
+        supplier("supplier_orders_email") = email
         admin.btn_save_settings.PerformClick()
         AddItem("P1", "", "1.00")
         AddItem("P2", "", "1.00", track:=False)
@@ -366,6 +370,220 @@ Public Class AdminTests
         RemoveHandler Application.Idle, h
         admin.load_data()
         Assert.Equal(2, CInt(admin.ds.Tables("settings").Rows(0)("receipt_type")))
+    End Sub
+
+    <Fact>
+    Public Sub Purchase_order_previewed_from_the_template_and_emailed_through_the_smtp_page()
+        Dim address = "orders-" & Guid.NewGuid.ToString("N") & "@acme.test"
+        Dim smtp = admin.ds.Tables("smtp_settings").Rows(0)
+        smtp("server_address") = "127.0.0.1"   ' the sink (stubs/updates)
+        smtp("email_account") = "shop@example.test"
+        smtp("ssl_enable") = False
+        File.WriteAllText(Path.Combine(folder.Dir, "Working", "POTemplate.html"), Global.DalvoRia.My.Resources.POTemplate)   ' as the till's start writes it
+        Dim po = NewOrder(address)
+        po.btn_save.PerformClick()
+        Dim html As String = Nothing
+        Dim h = Answering(Of html_preview)(Sub(f)
+                                               html = f.HTMLData
+                                               f.btn_email.PerformClick()
+                                           End Sub)
+        po.btn_email.PerformClick()
+        Dim until = Now.AddSeconds(30)
+        While Not closer.Texts.Any(Function(t) t.Contains("Email sent") Or t.Contains("error")) And Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+        RemoveHandler Application.Idle, h
+        Assert.Contains("Email sent successfully!", closer.Texts)
+        Assert.Contains("Item P1", html)
+        Dim sink = Path.Combine(If(Environment.GetEnvironmentVariable("SMTP_SINK_DIR"), "/tmp/smtp-sink"), "new")
+        Dim mail = Directory.GetFiles(sink).Select(Function(f) File.ReadAllText(f)).FirstOrDefault(Function(m) m.Contains(address))
+        Assert.NotNull(mail)
+        Assert.Contains("Subject: Purchase Order 1001", mail)
+        Assert.Equal(1, CInt(Stored("purchase_orders", "po_number", "1001")("po_state")))
+        po.Dispose()
+    End Sub
+
+    ' Account 1, "Bakery Ltd", with one invoiced sale on account (invoice 1001) as the payment
+    ' screen writes it; the accounts screen is left open on it with the invoice selected.
+    Private Function InvoicedAccount() As accounts
+        Dim acc = Global.DalvoRia.My.MyProject.Forms.accounts
+        acc.Show()
+        acc.btn_new.PerformClick()
+        acc.rb_business.Checked = True
+        acc.txt_name.Text = "Bakery Ltd"
+        acc.txt_address.Text = "1 High Street"
+        acc.btn_save.PerformClick()
+        Till.Sql("E", "INSERT INTO accounts (customer_acc_number, transaction_type, transaction_text, transaction_time, transaction_value, transaction_items, transaction_payment_type, customer_balance, invoice_number, transaction_discount, transaction_charge, transaction_discount_value, transaction_charge_value, transaction_vat_value, transaction_pos_id) VALUES (1, 'ACC DEBIT', 'Purchase on account', ?, 8.4, ?, 'Account=8.40', 8.4, 1001, 0, 0, 0, 0, 1, 1)",
+                 Now, "A1|Bread||2|1.20|2.40|0|1|0|,A2|Jam||2|3.00|6.00|20|1|0|")
+        acc.lv_business.Items(0).Selected = True
+        acc.lv_transactions.Items(0).Selected = True
+        Return acc
+    End Function
+
+    ' A logo saved on the company settings page: a red square.
+    Private Sub SaveLogo()
+        Dim logo As String = Path.Combine(folder.Dir, "logo.png")
+        Using bmp As New Drawing.Bitmap(60, 60)
+            Drawing.Graphics.FromImage(bmp).Clear(Drawing.Color.Red)
+            bmp.Save(logo, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        admin.ds.Tables("settings").Rows(0)("logo_path") = logo
+        admin.btn_save_settings.PerformClick()
+    End Sub
+
+    ' Answers the print dialog with OK (Mono's asks for a page range first).
+    Private Shared Function PrintDialogOK() As EventHandler
+        Return Answering(Of Form)(Sub(f)
+                                      If f.Text <> "Print" OrElse f.AcceptButton Is Nothing Then Exit Sub
+                                      For Each t In f.Controls.OfType(Of TextBox)()
+                                          t.Text = "1"
+                                      Next
+                                      CType(f.AcceptButton, Button).PerformClick()
+                                  End Sub)
+    End Function
+
+    ' Pages the preview form rendered for a document, read as it is shown, then closed.
+    Private Shared Function PreviewPages(ByVal show As Action) As List(Of Drawing.Printing.PreviewPageInfo)
+        Dim pages As New List(Of Drawing.Printing.PreviewPageInfo)
+        Dim h = Answering(Of preview)(Sub(f)
+                                          f.print_preview.Refresh()
+                                          Dim infos = GetType(PrintPreviewControl).GetField("page_infos", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f.print_preview)
+                                          If infos Is Nothing Then Exit Sub
+                                          pages.AddRange(CType(infos, Drawing.Printing.PreviewPageInfo()))
+                                          f.btn_close.PerformClick()
+                                      End Sub)
+        show()
+        RemoveHandler Application.Idle, h
+        Return pages
+    End Function
+
+    Private Shared Function RedPixels(ByVal page As Drawing.Printing.PreviewPageInfo) As Integer
+        Using bmp As New Drawing.Bitmap(page.Image)
+            For y = 0 To bmp.Height \ 4 Step 2
+                For x = bmp.Width \ 2 To bmp.Width - 1 Step 2
+                    Dim c = bmp.GetPixel(x, y)
+                    If c.R > 200 And c.G < 60 And c.B < 60 Then RedPixels += 1
+                Next
+            Next
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub Invoice_previewed_and_printed_with_the_logo_from_the_company_page()
+        SaveLogo()
+        Dim acc = InvoicedAccount()
+        Assert.True(acc.btn_preview.Enabled)
+        Dim pages = PreviewPages(Sub() acc.btn_preview.PerformClick())
+        Assert.Single(pages)
+        Assert.True(RedPixels(pages(0)) > 50, "logo not drawn")
+
+        Dim printer As New Drawing.Printing.PreviewPrintController
+        acc.invoice_document.PrintController = printer
+        Dim h = PrintDialogOK()
+        acc.btn_print.PerformClick()
+        RemoveHandler Application.Idle, h
+        Assert.Single(printer.GetPreviewPageInfo())
+        Assert.DoesNotContain(closer.Texts, Function(t) t.Contains("logo"))
+        acc.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Statement_for_a_period_previewed_and_printed()
+        SaveLogo()
+        Dim acc = InvoicedAccount()
+        Dim prompt = Global.DalvoRia.My.MyProject.Forms.statement_days_prompt
+        Dim h = Answering(Of statement_days_prompt)(Sub(f)
+                                                         f.dtp_start.Value = Today.AddDays(-7)
+                                                         f.dtp_end.Value = Today
+                                                         f.OK_Button.PerformClick()
+                                                     End Sub)
+        Dim pages = PreviewPages(Sub() acc.btn_statement_preview.PerformClick())
+        RemoveHandler Application.Idle, h
+        Assert.Single(pages)
+
+        Dim printer As New Drawing.Printing.PreviewPrintController
+        acc.statement_document.PrintController = printer
+        inputs.Replies.Enqueue("30")
+        h = PrintDialogOK()
+        acc.btn_statement_print.PerformClick()
+        RemoveHandler Application.Idle, h
+        Assert.Single(printer.GetPreviewPageInfo())
+        Assert.Equal(Today.AddDays(-30), prompt.StartDate)
+        Assert.DoesNotContain(closer.Texts, Function(t) t.Contains("No transactions") Or t.Contains("not available"))
+        acc.Dispose()
+        prompt.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Account_picker_hands_the_chosen_account_to_the_payment_screen()
+        InvoicedAccount().Dispose()
+        Dim mt = Global.DalvoRia.My.MyProject.Forms.MultiTender
+        Dim save_shown As Boolean = True
+        Dim h = Answering(Of accounts)(Sub(f)
+                                           save_shown = f.btn_save.Visible
+                                           f.lv_business.Items(0).Selected = True
+                                           f.btn_exit.PerformClick()
+                                       End Sub)
+        Run(mt, "btn_account_lookup_Click", mt, EventArgs.Empty)
+        RemoveHandler Application.Idle, h
+        Assert.False(save_shown)
+        Assert.Equal("1", mt.txt_acc_id.Text)
+        mt.Dispose()
+    End Sub
+
+    ' A saved till sale, shown in the transaction detail opened from the sales report.
+    Private Function SavedSaleDetail(ByRef id As Integer) As trans_detail
+        Till.Sql("E", "INSERT INTO transactions (transaction_time, transaction_station, transaction_vat, transaction_nonvat, transaction_cost, transaction_profit, transaction_items, transaction_discount, transaction_charge, transaction_charge_value, transaction_payment_type, transaction_user, transaction_customer, transaction_custom_1, transaction_custom_2, transaction_custom_3) VALUES (?, 1, 2.4, 0, 1, 1, ?, 0, 0, 0, 'Cash=2.40', 'Ann', -1, '', '', '')",
+                 Now, "A1|Bread||2|1.20|2.40|20|1|0|")
+        id = CInt(Till.Scalar("E", "SELECT MAX(transaction_id) FROM transactions"))
+        Dim sale As New DataTable
+        sale.Columns.Add("transaction_id") : sale.Columns.Add("transaction_items") : sale.Columns.Add("transaction_payment_type")
+        Dim rep = Global.DalvoRia.My.MyProject.Forms.reports
+        rep.SelectedTransaction = sale.Rows.Add(id, "A1|Bread||2|1.20|2.40|20|1|0|", "Cash=2.40")
+        Dim detail = Global.DalvoRia.My.MyProject.Forms.trans_detail
+        detail.Owner = rep
+        detail.Show()
+        Return detail
+    End Function
+
+    <Fact>
+    Public Sub Custom_fields_edited_for_a_saved_transaction_from_its_detail()
+        terminal_screen.ds.Tables("settings").Rows(0)("custom_field_name_1") = "Table"
+        terminal_screen.ds.Tables("settings").Rows(0)("custom_field_length_1") = 20
+        Dim id As Integer
+        Dim detail = SavedSaleDetail(id)
+        Dim h = Answering(Of custom)(Sub(f)
+                                         f.txt_1.Text = "12"
+                                         f.btn_save.PerformClick()
+                                     End Sub)
+        detail.btn_custom.PerformClick()
+        RemoveHandler Application.Idle, h
+        Assert.Equal("12", Till.Scalar("E", "SELECT transaction_custom_1 FROM transactions WHERE transaction_id = ?", id))
+        detail.Close()
+        Global.DalvoRia.My.MyProject.Forms.reports.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Saved_transaction_A4_receipt_reprinted_from_its_detail()
+        Dim home = File.ReadAllLines("/etc/passwd").First(Function(l) l.StartsWith(Environment.UserName & ":")).Split(":"c)(5)
+        Dim pdf As String = Path.Combine(home, "PDF")   ' CUPS-PDF's folder (stubs/cups)
+        Dim before = If(Directory.Exists(pdf), Directory.GetFiles(pdf).ToList, New List(Of String))
+        Dim id As Integer
+        Dim detail = SavedSaleDetail(id)
+        detail.btn_reprint.PerformClick()
+        Assert.DoesNotContain(closer.Texts, Function(t) t.Contains("receipt"))
+        Dim found As String = Nothing
+        Dim until = Now.AddSeconds(30)
+        While found Is Nothing And Now < until
+            Threading.Thread.Sleep(500)
+            If Directory.Exists(pdf) Then found = Directory.GetFiles(pdf, "Receipt*.pdf").Except(before).FirstOrDefault
+        End While
+        Assert.NotNull(found)
+        Threading.Thread.Sleep(500)
+        Assert.Matches("/Type\s*/Pages[^>]*/Count 1\b", File.ReadAllText(found))
+        detail.Close()
+        Global.DalvoRia.My.MyProject.Forms.reports.Dispose()
     End Sub
 
     ' Answers a modal dialog of type T from inside its loop; remove the handler afterwards.

@@ -8,7 +8,13 @@ Public Class TenderTests
     Implements IDisposable
 
     Private ReadOnly inst As New InstallFolder
-    Private ReadOnly closer As New MsgBoxCloser
+    Private ReadOnly closer As New MsgBoxCloser With {.Echo = True}
+    Private ReadOnly dbg As New Threading.Timer(Sub(o)
+                                                     Try
+                                                         Console.WriteLine("FORMS: " & String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(f) f.GetType.Name & If(f.Visible, "+", "-") & If(TypeOf f Is exception_dialog, CType(f, exception_dialog).ErrorText, ""))))
+                                                     Catch ex As Exception
+                                                     End Try
+                                                 End Sub, Nothing, 3000, 3000)
     Private ReadOnly till As terminal_screen
     Private mt As MultiTender
 
