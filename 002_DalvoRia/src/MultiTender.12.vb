@@ -180,9 +180,10 @@ Partial Public Class MultiTender
 
     ''' <summary>
     ''' Tendered includes the surcharges, so they are added to the total before the change is
-    ''' taken. Negative change is money still owed.
+    ''' taken. Negative change is money still owed. Load sets the tendered box before the total.
     ''' </summary>
     Private Sub CalculateChange()
+        If Not IsNumeric(txt_total.Text) Then Exit Sub
         txt_change.Text = String.Format("{0:c}", CDec(txt_tendered.Text) - (CDec(txt_total.Text) + SurchargeAmount))
     End Sub
 

@@ -109,7 +109,7 @@ Public Class TenderTests
 
     Private Shared Sub keys(ByVal form As MultiTender, ByVal text As String)
         For Each c In text
-            CType(CallByName(form, If(c = "."c, "btn_decimal", "btn_" & c), CallType.Get), Button).PerformClick()
+            CType(GetType(MultiTender).GetProperty(If(c = "."c, "btn_decimal", "btn_" & c), BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(form), Button).PerformClick()
         Next
     End Sub
 
@@ -160,7 +160,7 @@ Public Class TenderTests
     <Fact>
     Public Sub Cash_by_keypad_completes_sale_writes_transaction_stock_and_float()
         sell("1010")
-        Dim float_before = float_value()
+        exec("settings.mdb", "UPDATE settings SET float_value = 50")
         pay()
         Assert.Equal(String.Format("{0:c}", 10), mt.txt_total.Text)
         mt.btn_cash.PerformClick()
@@ -174,7 +174,7 @@ Public Class TenderTests
         Dim t = last_transaction()
         Assert.Equal("Cash=20.00,Change=10.00", t("transaction_payment_type"))
         Assert.Equal(9, CInt(query("epos-db.mdb", "SELECT item_stock_level FROM stock WHERE item_id = 'T10'").Rows(0)(0)))
-        Assert.Equal(float_before + 10, float_value())
+        Assert.Equal(60D, float_value())
         Assert.Equal(0, terminal_screen.checkout.Rows.Count)
     End Sub
 
@@ -443,5 +443,62 @@ Public Class TenderTests
             Assert.Equal(5, f.ReceiptTypeNumeric)
         End Using
         Assert.Equal(125, CInt(DalvoRia.My.Settings.accounts_margin_left))
+    End Sub
+
+    <Fact>
+    Public Sub Z_report_totals_the_sales_since_the_last_Z_then_commits_the_counted_float()
+        ' The first Z only anchors the period at the last transaction.
+        sell("1010")
+        pay()
+        mt.btn_cash.PerformClick()
+        mt.btn_exact.PerformClick()
+        complete()
+        till.btn_z.Enabled = True
+        till.btn_z.PerformClick()
+        Assert.Contains(closer.Texts, Function(x) x.StartsWith("This is the first time you have attempted to run a Z report"))
+        ' The period: £50 cash for £40 (change £10); £50 by £20 cheque and £30 debit card.
+        sell("1040")
+        pay()
+        mt.btn_cash.PerformClick()
+        keys(mt, "50.00")
+        mt.btn_ok.PerformClick()
+        complete()
+        sell("1010", "1040")
+        pay()
+        mt.btn_cheque.PerformClick()
+        keys(mt, "20.00")
+        mt.btn_ok.PerformClick()
+        mt.btn_debit_card.PerformClick()
+        mt.btn_exact.PerformClick()
+        complete()
+        Dim last_id = CInt(last_transaction()("transaction_id"))
+        exec("settings.mdb", "UPDATE settings SET rs232_enable = True")
+        Dim z As New CashUp
+        z.Show()
+        pump(Function() z.btn_submit.Enabled)
+        z.txt_actual_cash.Text = "39"
+        z.txt_actual_cheques.Text = "20"
+        z.txt_actual_cards.Text = "30"
+        z.btn_submit.PerformClick()
+        Assert.Equal("40.00", z.txt_expected_cash.Text)
+        Assert.Equal("1.00 DOWN", z.txt_error_cash.Text)
+        Assert.Equal("0.00", z.txt_error_cheques.Text)
+        Assert.Equal("0.00", z.txt_error_cards.Text)
+        Assert.Equal("90.00", z.txt_total_expected.Text)
+        Assert.Equal("39.00", z.txt_required_removal.Text)   ' fixed float 0.00
+        z.btn_print.PerformClick()   ' no port is open: the receipt file is written, the send fails
+        Dim receipt = File.ReadAllLines(Path.Combine(inst.Dir, "Working", "cashup_receipt.txt"))
+        For Each line In {"Total Goods @ 20%: |90.00", "Total VAT @ 20%: |15.00", "Total Cash: |40.00", "Total Cheques: |20.00", "Total Cards: |30.00", "Total On Accounts: |0.00"}
+            Assert.Contains(String.Format("{0,22}{1,10}", line.Split("|"c)(0), line.Split("|"c)(1)), receipt)
+        Next
+        Assert.Contains("     Txn Count: 2", receipt)
+        z.btn_close.PerformClick()
+        Assert.Contains(closer.Texts, Function(x) x.StartsWith("You have not yet printed a Z receipt"))
+        Assert.True(z.IsDisposed)
+        Dim settings = query("settings.mdb", "SELECT z_id, z_last_trans_id, float_value FROM settings").Rows(0)
+        Assert.Equal({1, last_id, 0}, {CInt(settings(0)), CInt(settings(1)), CInt(settings(2))})
+        Dim movement = query("settings.mdb", "SELECT * FROM terminal_float ORDER BY movement_id DESC").Rows(0)
+        Assert.StartsWith("Z RESET >> ", CStr(movement("movement_text")))
+        Assert.Equal(-39D, CDec(movement("movement_value")))
     End Sub
 End Class
