@@ -375,6 +375,7 @@ Public Class AdminTests
     <Fact>
     Public Sub Purchase_order_previewed_from_the_template_and_emailed_through_the_smtp_page()
         Dim address = "orders-" & Guid.NewGuid.ToString("N") & "@acme.test"
+        closer.Echo = True
         Dim smtp = admin.ds.Tables("smtp_settings").Rows(0)
         smtp("server_address") = "127.0.0.1"   ' the sink (stubs/updates)
         smtp("email_account") = "shop@example.test"
@@ -383,7 +384,7 @@ Public Class AdminTests
         Dim po = NewOrder(address)
         po.btn_save.PerformClick()
         Dim html As String = Nothing
-        Dim h = Answering(Of html_preview)(Sub(f)
+        Dim h = AnsweringOnce(Of html_preview)(Sub(f)
                                                html = f.HTMLData
                                                f.btn_email.PerformClick()
                                            End Sub)
@@ -434,7 +435,7 @@ Public Class AdminTests
 
     ' Answers the print dialog with OK (Mono's asks for a page range first).
     Private Shared Function PrintDialogOK() As EventHandler
-        Return Answering(Of Form)(Sub(f)
+        Return AnsweringOnce(Of Form)(Sub(f)
                                       If f.Text <> "Print" OrElse f.AcceptButton Is Nothing Then Exit Sub
                                       For Each t In f.Controls.OfType(Of TextBox)()
                                           t.Text = "1"
@@ -446,7 +447,7 @@ Public Class AdminTests
     ' Pages the preview form rendered for a document, read as it is shown, then closed.
     Private Shared Function PreviewPages(ByVal show As Action) As List(Of Drawing.Printing.PreviewPageInfo)
         Dim pages As New List(Of Drawing.Printing.PreviewPageInfo)
-        Dim h = Answering(Of preview)(Sub(f)
+        Dim h = AnsweringOnce(Of preview)(Sub(f)
                                           f.print_preview.Refresh()
                                           Dim infos = GetType(PrintPreviewControl).GetField("page_infos", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f.print_preview)
                                           If infos Is Nothing Then Exit Sub
@@ -493,7 +494,7 @@ Public Class AdminTests
         SaveLogo()
         Dim acc = InvoicedAccount()
         Dim prompt = Global.DalvoRia.My.MyProject.Forms.statement_days_prompt
-        Dim h = Answering(Of statement_days_prompt)(Sub(f)
+        Dim h = AnsweringOnce(Of statement_days_prompt)(Sub(f)
                                                          f.dtp_start.Value = Today.AddDays(-7)
                                                          f.dtp_end.Value = Today
                                                          f.OK_Button.PerformClick()
@@ -520,7 +521,7 @@ Public Class AdminTests
         InvoicedAccount().Dispose()
         Dim mt = Global.DalvoRia.My.MyProject.Forms.MultiTender
         Dim save_shown As Boolean = True
-        Dim h = Answering(Of accounts)(Sub(f)
+        Dim h = AnsweringOnce(Of accounts)(Sub(f)
                                            save_shown = f.btn_save.Visible
                                            f.lv_business.Items(0).Selected = True
                                            f.btn_exit.PerformClick()
@@ -553,7 +554,7 @@ Public Class AdminTests
         terminal_screen.ds.Tables("settings").Rows(0)("custom_field_length_1") = 20
         Dim id As Integer
         Dim detail = SavedSaleDetail(id)
-        Dim h = Answering(Of custom)(Sub(f)
+        Dim h = AnsweringOnce(Of custom)(Sub(f)
                                          f.txt_1.Text = "12"
                                          f.btn_save.PerformClick()
                                      End Sub)
@@ -568,7 +569,7 @@ Public Class AdminTests
     Public Sub Saved_transaction_A4_receipt_reprinted_from_its_detail()
         Dim home = File.ReadAllLines("/etc/passwd").First(Function(l) l.StartsWith(Environment.UserName & ":")).Split(":"c)(5)
         Dim pdf As String = Path.Combine(home, "PDF")   ' CUPS-PDF's folder (stubs/cups)
-        Dim before = If(Directory.Exists(pdf), Directory.GetFiles(pdf).ToList, New List(Of String))
+        Dim start = Now.AddSeconds(-1)
         Dim id As Integer
         Dim detail = SavedSaleDetail(id)
         detail.btn_reprint.PerformClick()
@@ -577,7 +578,7 @@ Public Class AdminTests
         Dim until = Now.AddSeconds(30)
         While found Is Nothing And Now < until
             Threading.Thread.Sleep(500)
-            If Directory.Exists(pdf) Then found = Directory.GetFiles(pdf, "Receipt*.pdf").Except(before).FirstOrDefault
+            If Directory.Exists(pdf) Then found = Directory.GetFiles(pdf, "*.pdf").FirstOrDefault(Function(f) File.GetLastWriteTime(f) > start)
         End While
         Assert.NotNull(found)
         Threading.Thread.Sleep(500)
@@ -595,6 +596,15 @@ Public Class AdminTests
                                 End Sub
         AddHandler Application.Idle, h
         Return h
+    End Function
+
+    ' As Answering, but each form once: a box the answer shows runs its own loop, where the
+    ' handler would otherwise answer the same form again.
+    Private Shared Function AnsweringOnce(Of T As Form)(ByVal answer As Action(Of T)) As EventHandler
+        Dim seen As New HashSet(Of Form)
+        Return Answering(Of T)(Sub(f)
+                                   If seen.Add(f) Then answer(f)
+                               End Sub)
     End Function
 End Class
 

@@ -109,26 +109,33 @@ Public Class TenderTests
 
     Private Shared Sub keys(ByVal form As MultiTender, ByVal text As String)
         For Each c In text
-            CType(GetType(MultiTender).GetProperty(If(c = "."c, "btn_decimal", "btn_" & c), BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(form), Button).PerformClick()
+            tap(CType(GetType(MultiTender).GetProperty(If(c = "."c, "btn_decimal", "btn_" & c), BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(form), Button))
         Next
     End Sub
 
-    ' Complete Sale, then answer each "press 'Complete Sale'" step until the screen closes.
+    ' A click as the user's: the button takes the focus first, so the box the handler focuses gets Enter.
+    Private Shared Sub tap(ByVal b As Button)
+        b.Focus()
+        b.PerformClick()
+    End Sub
+
+    ' Complete Sale, then answer each "press 'Complete Sale'" step (once per step text) until the screen closes.
     Private Sub complete()
         mt.btn_confirm.PerformClick()
+        Dim answered As String = ""
+        Dim item As ToolStripItem = mt.btn_confirm
         Dim sw = Stopwatch.StartNew
         Do Until mt.IsDisposed OrElse sw.Elapsed.TotalSeconds > 30
-            If mt.lab_instructions.Text.Contains("press 'Complete Sale'") Or mt.lab_instructions.Text.Contains("Press 'Complete Sale'") Then
-                Dim item As ToolStripItem = mt.btn_confirm
+            Dim text = mt.lab_instructions.Text
+            If text <> answered And text.ToLower.Contains("press 'complete sale'") Then
+                answered = text
                 GetType(ToolStripItem).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(item, {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
                 wait(800)
                 GetType(ToolStripItem).GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(item, {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
-                wait(300)
-                If Not mt.IsDisposed Then mt.lab_instructions.Text = ""
             End If
             wait(50)
         Loop
-        Assert.True(mt.IsDisposed, "sale not completed: " & String.Join(" | ", closer.Texts))
+        Assert.True(mt.IsDisposed, "sale not completed: " & String.Join(" | ", closer.Texts.Skip(closer.Texts.Count - 2)) & " / " & mt.lab_instructions.Text)
     End Sub
 
     Private Shared Sub wait(ByVal ms As Integer)
@@ -153,6 +160,18 @@ Public Class TenderTests
         exec("epos-db.mdb", "INSERT INTO stock (item_id, item_barcode, item_description, item_cost_incvat, item_retail, item_tax_rate, item_stock_level, item_promo_type, item_promo_quantity, item_promo_discount, item_box_code, item_box_quantity, item_box_cost, item_udkey, item_ud_index, item_supplier_code, price_half, price_double, item_department, item_promo_group, max_units_per_sale, track_level, required_age, refund_auth, text_note, storage_level) VALUES ('" & id & "', '10" & retail & "', '" & id & "', " & cost & ", " & retail & ", 20, 10, 'None', 0, 0, '', 0, 0, '-1', 0, '-1', -1, -1, -1, -1, -1, True, -1, False, False, 0)")
     End Sub
 
+    ' Chip & PIN on, with the slip printer it needs (the OPOS stand-in), as admin would set them.
+    Private Sub chip_and_pin()
+        exec("settings.mdb", "UPDATE eft_settings SET eft_enable = True")
+        exec("settings.mdb", "UPDATE settings SET rs232_enable = True, opos_printer_enable = True, opos_printer_id = '-1'")
+        For Each c In {"rs232_enable", "opos_printer_enable"}
+            terminal_screen.ds.Tables("settings").Rows(0)(c) = True
+        Next
+        terminal_screen.ds.Tables("settings").Rows(0)("opos_printer_id") = "-1"
+        OPOS.start_opos()
+        terminal_screen.eft_enable = True
+    End Sub
+
     Private Sub add_customer(ByVal number As Integer, ByVal limit As Decimal, ByVal blocked As Boolean)
         exec("epos-db.mdb", "INSERT INTO customers (customer_acc_number, customer_first_name, customer_surname, customer_business, customer_business_name, customer_credit_limit, customer_blocked, charge_type, customer_discount, customer_discount_break) VALUES (" & number & ", 'Ann', 'Smith', False, '', " & limit & ", " & blocked & ", 0, 0, 0)")
     End Sub
@@ -163,10 +182,10 @@ Public Class TenderTests
         exec("settings.mdb", "UPDATE settings SET float_value = 50")
         pay()
         Assert.Equal(String.Format("{0:c}", 10), mt.txt_total.Text)
-        mt.btn_cash.PerformClick()
+        tap(mt.btn_cash)
         keys(mt, "20.00")
         Assert.Equal("20.00", mt.txt_value.Text)
-        mt.btn_ok.PerformClick()
+        tap(mt.btn_ok)
         Assert.Equal(1, mt.lv_payments.Items.Count)
         Assert.Equal(String.Format("{0:c}", 20), mt.txt_tendered.Text)
         Assert.Equal(String.Format("{0:c}", 10), mt.txt_change.Text)
@@ -182,15 +201,15 @@ Public Class TenderTests
     Public Sub Quick_cash_then_exact_cheque_covers_the_sale()
         sell("1040")
         pay()
-        mt.btn_cash.PerformClick()
-        mt.btn_20pounds.PerformClick()
-        mt.btn_5pounds.PerformClick()
+        tap(mt.btn_cash)
+        tap(mt.btn_20pounds)
+        tap(mt.btn_5pounds)
         Assert.Equal("25.00", mt.txt_value.Text)
-        mt.btn_ok.PerformClick()
+        tap(mt.btn_ok)
         Assert.Equal(String.Format("{0:c}", -15), mt.txt_change.Text)
         Assert.False(mt.btn_cash.Enabled)
-        mt.btn_cheque.PerformClick()
-        mt.btn_exact.PerformClick()
+        tap(mt.btn_cheque)
+        tap(mt.btn_exact)
         Assert.Equal(String.Format("{0:c}", 15), mt.lv_payments.Items(1).SubItems(1).Text)
         Assert.Equal(String.Format("{0:c}", 0), mt.txt_change.Text)
         Assert.False(mt.btn_credit_card.Enabled)
@@ -205,9 +224,9 @@ Public Class TenderTests
         exec("settings.mdb", "UPDATE settings SET " & setting & " = " & value)
         sell("1040")
         pay()
-        If type = "Credit Card" Then mt.btn_credit_card.PerformClick() Else mt.btn_debit_card.PerformClick()
+        If type = "Credit Card" Then tap(mt.btn_credit_card) Else tap(mt.btn_debit_card)
         Assert.True(mt.check_apply_surcharge.Checked)
-        mt.btn_exact.PerformClick()
+        tap(mt.btn_exact)
         Assert.Equal(String.Format("{0:c}", surcharge), mt.lv_payments.Items(0).SubItems(2).Text)
         Assert.Equal(String.Format("{0:c}", 40 + surcharge), mt.txt_tendered.Text)
         Assert.Equal(String.Format("{0:c}", 0), mt.txt_change.Text)
@@ -221,9 +240,9 @@ Public Class TenderTests
     Public Sub Insufficient_funds_refused()
         sell("1010")
         pay()
-        mt.btn_cash.PerformClick()
-        mt.btn_5pounds.PerformClick()
-        mt.btn_ok.PerformClick()
+        tap(mt.btn_cash)
+        tap(mt.btn_5pounds)
+        tap(mt.btn_ok)
         mt.btn_confirm.PerformClick()
         Assert.Contains(closer.Texts, Function(x) x.StartsWith("Insufficient funds"))
         Assert.False(mt.TransactionWorker.IsBusy)
@@ -235,18 +254,18 @@ Public Class TenderTests
         exec("settings.mdb", "UPDATE eft_settings SET cashback_enable = True")
         sell("1010")
         pay()
-        mt.btn_credit_card.PerformClick()
+        tap(mt.btn_credit_card)
         keys(mt, "20.00")
-        mt.btn_ok.PerformClick()
+        tap(mt.btn_ok)
         mt.btn_confirm.PerformClick()
         Assert.Contains(closer.Texts, Function(x) x.StartsWith("Change value is greater than cashback"))
         ' Edit the line: £10 plus £10 cashback
         mt.lv_payments.Items(0).Selected = True
         Assert.Equal("Delete", mt.btn_cancel.Text)
-        mt.btn_clr.PerformClick()
+        tap(mt.btn_clr)
         keys(mt, "10.00")
         mt.txt_cashback.Text = "10.00"
-        mt.btn_ok.PerformClick()
+        tap(mt.btn_ok)
         Assert.Equal(String.Format("{0:c}", 10), mt.txt_change.Text)
         complete()
         Assert.Equal("Credit Card=20.00,Change=10.00", last_transaction()("transaction_payment_type"))
@@ -258,29 +277,29 @@ Public Class TenderTests
         add_customer(1002, 0, True)
         sell("1040", "1040")
         pay()
-        mt.btn_account.PerformClick()
+        tap(mt.btn_account)
         mt.txt_acc_id.Text = "1001"
         mt.txt_acc_id.Focus()
-        mt.btn_ok.PerformClick()
+        tap(mt.btn_ok)
         Assert.Contains("Ann Smith", mt.lab_account_name.Text)
-        mt.btn_exact.PerformClick()
+        tap(mt.btn_exact)
         Assert.Contains(closer.Texts, Function(x) x.StartsWith("This transaction would exceed this customers credit limit"))
         Assert.Equal(0, mt.lv_payments.Items.Count)
         mt.txt_acc_id.Text = "1002"
         mt.txt_acc_id.Focus()
-        mt.btn_ok.PerformClick()
-        mt.btn_exact.PerformClick()
+        tap(mt.btn_ok)
+        tap(mt.btn_exact)
         Assert.Contains(closer.Texts, Function(x) x.Contains("account has been blocked"))
         Assert.Equal(0, mt.lv_payments.Items.Count)
         ' Within the limit: £40 on account, £40 cash
         mt.txt_acc_id.Text = "1001"
         mt.txt_acc_id.Focus()
-        mt.btn_ok.PerformClick()
-        mt.btn_clr.PerformClick()
+        tap(mt.btn_ok)
+        tap(mt.btn_clr)
         keys(mt, "40.00")
-        mt.btn_ok.PerformClick()
-        mt.btn_cash.PerformClick()
-        mt.btn_exact.PerformClick()
+        tap(mt.btn_ok)
+        tap(mt.btn_cash)
+        tap(mt.btn_exact)
         complete()
         Dim ledger = query("epos-db.mdb", "SELECT * FROM accounts WHERE customer_acc_number = 1001")
         Assert.Equal(1, ledger.Rows.Count)
@@ -299,12 +318,12 @@ Public Class TenderTests
         pay()
         Assert.Equal("Account", mt.txt_type.Text)
         mt.txt_acc_id.Text = "1001"
-        mt.btn_ok.PerformClick()
+        tap(mt.btn_ok)
         keys(mt, "25.00")
-        mt.btn_ok.PerformClick()
+        tap(mt.btn_ok)
         Assert.Equal(String.Format("{0:c}", 25), mt.txt_total.Text)
-        mt.btn_cash.PerformClick()
-        mt.btn_exact.PerformClick()
+        tap(mt.btn_cash)
+        tap(mt.btn_exact)
         complete()
         Dim ledger = query("epos-db.mdb", "SELECT * FROM accounts WHERE customer_acc_number = 1001")
         Assert.Equal("ACC CREDIT", ledger.Rows(0)("transaction_type"))
@@ -319,8 +338,8 @@ Public Class TenderTests
         sell("1010")
         pay()
         Assert.Equal(String.Format("{0:c}", -10), mt.txt_total.Text)
-        mt.btn_cash.PerformClick()
-        mt.btn_exact.PerformClick()
+        tap(mt.btn_cash)
+        tap(mt.btn_exact)
         Assert.Equal(String.Format("{0:c}", -10), mt.txt_tendered.Text)
         Assert.Contains("refund total has now been covered", mt.lab_instructions.Text)
         complete()
@@ -329,13 +348,12 @@ Public Class TenderTests
 
     <Fact>
     Public Sub Chip_and_pin_sale_saves_both_card_receipts()
-        exec("settings.mdb", "UPDATE eft_settings SET eft_enable = True")
-        terminal_screen.eft_enable = True
+        chip_and_pin()
         sell("1010")
         pay()
         Assert.Equal("EFT System Ready...", mt.lab_systems_status.Text)
-        mt.btn_debit_card.PerformClick()
-        mt.btn_exact.PerformClick()
+        tap(mt.btn_debit_card)
+        tap(mt.btn_exact)
         complete()
         Dim customer = File.ReadAllText(Path.Combine(inst.Dir, "Working", "customer_receipt.txt"))
         Assert.StartsWith("CUSTOMER RECEIPT", customer)
@@ -346,12 +364,11 @@ Public Class TenderTests
 
     <Fact>
     Public Sub Declined_card_voids_the_sale_and_leaves_it_open_for_another_tender()
-        exec("settings.mdb", "UPDATE eft_settings SET eft_enable = True")
-        terminal_screen.eft_enable = True
+        chip_and_pin()
         sell("1010")
         pay()
-        mt.btn_credit_card.PerformClick()
-        mt.btn_exact.PerformClick()
+        tap(mt.btn_credit_card)
+        tap(mt.btn_exact)
         EFTSystem.NextResult = "DECLINED"
         mt.btn_confirm.PerformClick()
         pump(Function() mt.btn_reject.Enabled And Not mt.TransactionWorker.IsBusy)
@@ -361,10 +378,10 @@ Public Class TenderTests
         Assert.False(mt.IsDisposed)
         ' delete the card line and pay cash instead
         mt.lv_payments.Items(0).Selected = True
-        mt.btn_cancel.PerformClick()
+        tap(mt.btn_cancel)
         Assert.Equal(0, mt.lv_payments.Items.Count)
-        mt.btn_cash.PerformClick()
-        mt.btn_exact.PerformClick()
+        tap(mt.btn_cash)
+        tap(mt.btn_exact)
         complete()
         Assert.StartsWith("Cash=10.00", CStr(last_transaction()("transaction_payment_type")))
     End Sub
@@ -373,8 +390,8 @@ Public Class TenderTests
     Public Sub Reject_returns_to_the_sale_with_a_fresh_payment_screen()
         sell("1010")
         pay()
-        mt.btn_cash.PerformClick()
-        mt.btn_exact.PerformClick()
+        tap(mt.btn_cash)
+        tap(mt.btn_exact)
         mt.btn_reject.PerformClick()
         Assert.True(mt.IsDisposed)
         Assert.Null(last_transaction())
@@ -450,8 +467,8 @@ Public Class TenderTests
         ' The first Z only anchors the period at the last transaction.
         sell("1010")
         pay()
-        mt.btn_cash.PerformClick()
-        mt.btn_exact.PerformClick()
+        tap(mt.btn_cash)
+        tap(mt.btn_exact)
         complete()
         till.btn_z.Enabled = True
         till.btn_z.PerformClick()
@@ -459,17 +476,17 @@ Public Class TenderTests
         ' The period: £50 cash for £40 (change £10); £50 by £20 cheque and £30 debit card.
         sell("1040")
         pay()
-        mt.btn_cash.PerformClick()
+        tap(mt.btn_cash)
         keys(mt, "50.00")
-        mt.btn_ok.PerformClick()
+        tap(mt.btn_ok)
         complete()
         sell("1010", "1040")
         pay()
-        mt.btn_cheque.PerformClick()
+        tap(mt.btn_cheque)
         keys(mt, "20.00")
-        mt.btn_ok.PerformClick()
-        mt.btn_debit_card.PerformClick()
-        mt.btn_exact.PerformClick()
+        tap(mt.btn_ok)
+        tap(mt.btn_debit_card)
+        tap(mt.btn_exact)
         complete()
         Dim last_id = CInt(last_transaction()("transaction_id"))
         exec("settings.mdb", "UPDATE settings SET rs232_enable = True")

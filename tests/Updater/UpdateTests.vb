@@ -158,17 +158,18 @@ Public Class UpdateTests
             File.WriteAllText(Path.Combine(inst.Dir, "Updater.exe"), "old updater")
             File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "file_update.exe"), Path.Combine(inst.Dir, "file_update.exe"))
             Publish("1.3.0.4", "1.3.0.9", Hex("new updater"))
-            Dim texts = InChild(name)
+            Dim updater = Path.Combine(inst.Dir, "Updater.exe")
+            ' file_update waits a second, moves Updates\Updater.exe into place and says so in a box
+            ' that no one closes in its process: it is ended once the move is seen.
+            Dim texts = InChild(name, after_exit:=Sub()
+                                                      Try
+                                                          Pump(Function() File.Exists(updater) AndAlso File.ReadAllText(updater) = "new updater", 30)
+                                                      Finally
+                                                          EndStarted(inst)
+                                                      End Try
+                                                  End Sub)
             Assert.Contains(texts, Function(t) t.StartsWith("The update service must now close"))
-            ' the verified copy, or already moved into place by file_update, which Updater starts as it ends
-            Dim copies = {Path.Combine(inst.Dir, "Updates", "Updater.exe"), Path.Combine(inst.Dir, "Updater.exe")}
-            Assert.Contains(copies, Function(c) File.Exists(c) AndAlso File.ReadAllText(c) = "new updater")
-            For Each pid In Directory.GetDirectories("/proc").Select(Function(d) Path.GetFileName(d)).Where(Function(d) d.All(AddressOf Char.IsDigit))
-                Try
-                    If File.ReadAllText("/proc/" & pid & "/cmdline").Contains(inst.Dir) Then Process.GetProcessById(CInt(pid)).Kill()
-                Catch ex As Exception
-                End Try
-            Next
+            Assert.False(File.Exists(Path.Combine(inst.Dir, "Updates", "Updater.exe")))
         End Using
     End Sub
 

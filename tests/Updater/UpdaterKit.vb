@@ -95,8 +95,9 @@ Public MustInherit Class UpdaterKit
     End Function
 
     ' A test body that ends with End runs again in a child xunit run (UPDATER_CHILD names it);
-    ' returns the texts of the message boxes the child showed.
-    Protected Shared Function InChild(ByVal test As String, Optional ByVal env As Dictionary(Of String, String) = Nothing) As List(Of String)
+    ' returns the texts of the message boxes the child showed. after_exit runs once the child has
+    ' ended; it must end any program the child started, since that one holds the child's output open.
+    Protected Shared Function InChild(ByVal test As String, Optional ByVal env As Dictionary(Of String, String) = Nothing, Optional ByVal after_exit As Action = Nothing) As List(Of String)
         Dim runner = Environment.GetCommandLineArgs()(0)   ' xunit.console.exe
         Dim psi As New ProcessStartInfo("mono", """" & runner & """ """ & GetType(UpdaterKit).Assembly.Location & """ -noshadow -method " & test) With {.UseShellExecute = False, .RedirectStandardOutput = True}
         psi.EnvironmentVariables("UPDATER_CHILD") = test
@@ -108,9 +109,20 @@ Public MustInherit Class UpdaterKit
         Using p = Process.Start(psi)
             Dim output = p.StandardOutput.ReadToEndAsync()
             If Not p.WaitForExit(120000) Then p.Kill()
+            If after_exit IsNot Nothing Then after_exit()
             Return output.Result.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Where(Function(l) l.StartsWith("MsgBox: ")).Select(Function(l) l.Substring(8).Replace("\n", vbLf)).ToList
         End Using
     End Function
+
+    ' Ends the programs started from the install folder (their command line names it).
+    Protected Shared Sub EndStarted(ByVal inst As InstallFolder)
+        For Each pid In Directory.GetDirectories("/proc").Select(Function(d) Path.GetFileName(d)).Where(Function(d) d.All(AddressOf Char.IsDigit))
+            Try
+                If File.ReadAllText("/proc/" & pid & "/cmdline").Contains(inst.Dir) Then Process.GetProcessById(CInt(pid)).Kill()
+            Catch ex As Exception
+            End Try
+        Next
+    End Sub
 
     Protected Shared Function IsChild(ByVal test As String) As Boolean
         Return Environment.GetEnvironmentVariable("UPDATER_CHILD") = test
