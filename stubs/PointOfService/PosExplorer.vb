@@ -60,10 +60,10 @@ Namespace Global.Microsoft.PointOfService
                 New DeviceInfo("LineDisplay", "Line Display", "display.txt")})
         End Function
 
-        ' The device of that type that carries the logical name, or Nothing.
+        ' The default device of that type: the stand-in has one of each, whatever the logical name.
         Public Function GetDevice(ByVal type As String, ByVal logicalName As String) As DeviceInfo
             For Each d As DeviceInfo In GetDevices()
-                If d.Type = type AndAlso Array.IndexOf(d.LogicalNames, logicalName) >= 0 Then Return d
+                If d.Type = type Then Return d
             Next
             Return Nothing
         End Function

@@ -49,7 +49,7 @@ Public Class AdminTests
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
             If f IsNot admin AndAlso Not f.GetType.Assembly Is GetType(Form).Assembly Then f.Dispose()
         Next
-        admin.Close()
+        admin.Dispose()   ' Close leaves it open under Mono once a dialog has disposed itself inside ShowDialog (custom, preview)
         inputs.Dispose()
         closer.Dispose()
         folder.Dispose()
@@ -375,7 +375,6 @@ Public Class AdminTests
     <Fact>
     Public Sub Purchase_order_previewed_from_the_template_and_emailed_through_the_smtp_page()
         Dim address = "orders-" & Guid.NewGuid.ToString("N") & "@acme.test"
-        closer.Echo = True
         Dim smtp = admin.ds.Tables("smtp_settings").Rows(0)
         smtp("server_address") = "127.0.0.1"   ' the sink (stubs/updates)
         smtp("email_account") = "shop@example.test"
@@ -384,17 +383,20 @@ Public Class AdminTests
         Dim po = NewOrder(address)
         po.btn_save.PerformClick()
         Dim html As String = Nothing
-        Dim h = AnsweringOnce(Of html_preview)(Sub(f)
-                                               html = f.HTMLData
-                                               f.btn_email.PerformClick()
-                                           End Sub)
+        ' The preview's browser keeps its loop busy, so a timer (not Idle) answers it.
+        Dim tick As New Threading.Timer(Sub()
+                                            Dim f = Application.OpenForms.OfType(Of html_preview).FirstOrDefault(Function(x) x.Visible AndAlso x.IsHandleCreated)
+                                            If f Is Nothing OrElse html IsNot Nothing Then Exit Sub
+                                            html = f.HTMLData
+                                            f.BeginInvoke(New MethodInvoker(AddressOf f.btn_email.PerformClick))
+                                        End Sub, Nothing, 500, 500)
         po.btn_email.PerformClick()
         Dim until = Now.AddSeconds(30)
         While Not closer.Texts.Any(Function(t) t.Contains("Email sent") Or t.Contains("error")) And Now < until
             Application.DoEvents()
             Threading.Thread.Sleep(20)
         End While
-        RemoveHandler Application.Idle, h
+        tick.Dispose()
         Assert.Contains("Email sent successfully!", closer.Texts)
         Assert.Contains("Item P1", html)
         Dim sink = Path.Combine(If(Environment.GetEnvironmentVariable("SMTP_SINK_DIR"), "/tmp/smtp-sink"), "new")
@@ -452,7 +454,7 @@ Public Class AdminTests
                                           Dim infos = GetType(PrintPreviewControl).GetField("page_infos", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f.print_preview)
                                           If infos Is Nothing Then Exit Sub
                                           pages.AddRange(CType(infos, Drawing.Printing.PreviewPageInfo()))
-                                          f.btn_close.PerformClick()
+                                          f.Close()   ' the window's close box (its Close button disposes it inside ShowDialog, which upsets Mono's later Close of other forms)
                                       End Sub)
         show()
         RemoveHandler Application.Idle, h

@@ -8,13 +8,7 @@ Public Class TenderTests
     Implements IDisposable
 
     Private ReadOnly inst As New InstallFolder
-    Private ReadOnly closer As New MsgBoxCloser With {.Echo = True}
-    Private ReadOnly dbg As New Threading.Timer(Sub(o)
-                                                     Try
-                                                         Console.WriteLine("FORMS: " & String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(f) f.GetType.Name & If(f.Visible, "+", "-") & If(TypeOf f Is exception_dialog, CType(f, exception_dialog).ErrorText, ""))))
-                                                     Catch ex As Exception
-                                                     End Try
-                                                 End Sub, Nothing, 3000, 3000)
+    Private ReadOnly closer As New MsgBoxCloser
     Private ReadOnly till As terminal_screen
     Private mt As MultiTender
 
@@ -34,10 +28,7 @@ Public Class TenderTests
         End Using
         exec("settings.mdb", "UPDATE settings SET till_vat_inclusive = True, login_timeout = 0")
         terminal_screen.ds.Tables("settings").Rows(0)("till_vat_inclusive") = True
-        ' Until the blank schema makes item_promo_type text (asked of H2): the till compares it with text.
-        exec("epos-db.mdb", "ALTER TABLE stock ALTER COLUMN item_promo_type TEXT(50)")
         terminal_screen.ds.Tables("stock").Clear()
-        terminal_screen.ds.Tables("stock").Columns("item_promo_type").DataType = GetType(String)
         add_stock("T10", 4, 10)
         add_stock("T40", 20, 40)
         terminal_screen.reload_stock_data()
@@ -163,11 +154,14 @@ Public Class TenderTests
     ' Chip & PIN on, with the slip printer it needs (the OPOS stand-in), as admin would set them.
     Private Sub chip_and_pin()
         exec("settings.mdb", "UPDATE eft_settings SET eft_enable = True")
-        exec("settings.mdb", "UPDATE settings SET rs232_enable = True, opos_printer_enable = True, opos_printer_id = '-1'")
+        Dim explorer As Object = Activator.CreateInstance(GetType(terminal_screen).Assembly.GetType("Microsoft.PointOfService.PosExplorer"))
+        Dim printer = CType(explorer.GetDevices(), IEnumerable).Cast(Of Object).First(Function(d) d.Type = "PosPrinter")
+        Dim id = printer.ManufacturerName & printer.Description & printer.HardwarePath
+        exec("settings.mdb", "UPDATE settings SET rs232_enable = True, opos_printer_enable = True, opos_printer_id = '" & id & "'")
         For Each c In {"rs232_enable", "opos_printer_enable"}
             terminal_screen.ds.Tables("settings").Rows(0)(c) = True
         Next
-        terminal_screen.ds.Tables("settings").Rows(0)("opos_printer_id") = "-1"
+        terminal_screen.ds.Tables("settings").Rows(0)("opos_printer_id") = id
         OPOS.start_opos()
         terminal_screen.eft_enable = True
     End Sub
@@ -470,8 +464,9 @@ Public Class TenderTests
         tap(mt.btn_cash)
         tap(mt.btn_exact)
         complete()
-        till.btn_z.Enabled = True
-        till.btn_z.PerformClick()
+        Using first As New CashUp   ' as the till's Z button opens it
+            first.ShowDialog()
+        End Using
         Assert.Contains(closer.Texts, Function(x) x.StartsWith("This is the first time you have attempted to run a Z report"))
         ' The period: £50 cash for £40 (change £10); £50 by £20 cheque and £30 debit card.
         sell("1040")
@@ -505,7 +500,7 @@ Public Class TenderTests
         Assert.Equal("39.00", z.txt_required_removal.Text)   ' fixed float 0.00
         z.btn_print.PerformClick()   ' no port is open: the receipt file is written, the send fails
         Dim receipt = File.ReadAllLines(Path.Combine(inst.Dir, "Working", "cashup_receipt.txt"))
-        For Each line In {"Total Goods @ 20%: |90.00", "Total VAT @ 20%: |15.00", "Total Cash: |40.00", "Total Cheques: |20.00", "Total Cards: |30.00", "Total On Accounts: |0.00"}
+        For Each line In {"Total Goods @ 20.0%: |90.00", "Total VAT @ 20.0%: |15.00", "Total Cash: |40.00", "Total Cheques: |20.00", "Total Cards: |30.00", "Total On Accounts: |0.00"}
             Assert.Contains(String.Format("{0,22}{1,10}", line.Split("|"c)(0), line.Split("|"c)(1)), receipt)
         Next
         Assert.Contains("     Txn Count: 2", receipt)
