@@ -454,7 +454,7 @@ Public Class AdminTests
                                           Dim infos = GetType(PrintPreviewControl).GetField("page_infos", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f.print_preview)
                                           If infos Is Nothing Then Exit Sub
                                           pages.AddRange(CType(infos, Drawing.Printing.PreviewPageInfo()))
-                                          f.Close()   ' the window's close box (its Close button disposes it inside ShowDialog, which upsets Mono's later Close of other forms)
+                                          f.Close()   ' the window's close box
                                       End Sub)
         show()
         RemoveHandler Application.Idle, h
