@@ -24,16 +24,23 @@ for s in "$root"/stubs/*/service.sh; do
   source "$s" start
 done
 
+# Each test class runs in a process of its own: the programs keep their state in Shared fields
+# and default form instances, which one class's tests would otherwise leave to the next.
 rc=0
-HOME="$run/home" TMPDIR="$run/tmp" timeout "${TEST_TIMEOUT:-2400}" xvfb-run -a -s "-screen 0 1280x1024x24" \
-  mono "$runner" tests/bin/Debug/net48/Tests.exe -noshadow -parallel none -verbose -xml "$run/results.xml" || rc=$?
+classes=$(grep -rlE "<(Fact|Theory)" tests --include=*.vb | xargs grep -hoP '^\s*Public (NotInheritable )?Class \K\w+Tests\b' | sort -u)
+for c in $classes; do
+  HOME="$run/home" TMPDIR="$run/tmp" timeout "${TEST_TIMEOUT:-900}" xvfb-run -a -s "-screen 0 1280x1024x24" \
+    mono "$runner" tests/bin/Debug/net48/Tests.exe -noshadow -parallel none -verbose -class "Tests.$c" -xml "$run/results-$c.xml" || rc=1
+done
 
-python3 - "$run/results.xml" <<'PY' || rc=1
+python3 - "$run"/results-*.xml <<'PY' || rc=1
 import sys, xml.etree.ElementTree as ET
-try:
-    asm = ET.parse(sys.argv[1]).getroot().findall("assembly")
-except Exception:
-    asm = []
+asm = []
+for f in sys.argv[1:]:
+    try:
+        asm += ET.parse(f).getroot().findall("assembly")
+    except Exception:
+        pass
 passed = sum(int(a.get("passed", 0)) for a in asm)
 failed = sum(int(a.get("failed", 0)) + int(a.get("errors", 0)) for a in asm)
 print(f"{passed} passed, {failed} failed")
