@@ -200,25 +200,7 @@ Partial Public Class reports
         ReceiptFile.WriteLine()
         ReceiptFile.Close()
 
-        Try
-            Dim ReceiptStream As New IO.StreamReader(terminal_screen.path & "\Working\totals_receipt.txt")
-
-            If Not ds.Tables("settings").Rows(0)("opos_printer_enable") Then
-                terminal_screen.printer_port.Write(ReceiptStream.ReadToEnd())
-                If ds.Tables("settings").Rows(0)("autocut_enable") Then
-                    For Each code As String In Split(printer_codes.cut_code, ",")
-                        terminal_screen.printer_port.Write(ChrW(CInt(code)))
-                    Next code
-                End If
-            Else
-                OPOS.opos_printer.PrintNormal(PrinterStation.Receipt, ReceiptStream.ReadToEnd())
-                If ds.Tables("settings").Rows(0)("autocut_enable") Then OPOS.opos_printer.CutPaper(100)
-            End If
-
-            ReceiptStream.Close()
-        Catch ex As Exception
-            MsgBox("A printing error occured!" & vbCr & vbCr & ex.Message, MsgBoxStyle.Exclamation)
-        End Try
+        terminal_screen.PrintSlipReceipt(IO.File.ReadAllText(terminal_screen.path & "\Working\totals_receipt.txt"))
     End Sub
 #End Region
 End Class
