@@ -113,3 +113,118 @@ Public Module TestHost
         End Using
     End Function
 End Module
+
+' The programs' dialogs, worked from a test inside their own modal loops. Whether a window takes
+' input is Mono's view of it (XplatUI), apart from Control.Enabled.
+Public Module ModalDialogs
+
+    Private ReadOnly xplat As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUI")
+    Private ReadOnly shown As FieldInfo = GetType(Form).GetField("shown_raised", BindingFlags.NonPublic Or BindingFlags.Instance)   ' Load has run
+
+    Public Function TakesInput(ByVal form As Form) As Boolean
+        Return CBool(xplat.GetMethod("IsEnabled", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, {form.Handle}))
+    End Function
+
+    ' Runs show, which opens a dialog of type T with ShowDialog as the program does, and works the
+    ' dialog with act from inside its modal loop once it is shown and takes input. Returns whether the loop then ended by itself and
+    ' left owner taking input again. A loop still running 5 s after act is ended with a quit message.
+    Public Function EndsAndFreesOwner(Of T As Form)(ByVal owner As Form, ByVal show As Action, ByVal act As Action(Of T)) As Boolean
+        Dim state As Integer   ' 0 waiting for the dialog, 1 acting, 2 acted
+        Dim since As Stopwatch = Nothing
+        Dim hung As Boolean
+        Dim failure As Exception = Nothing
+        Dim tick As New Timer With {.Interval = 100}
+        AddHandler tick.Tick, Sub()
+                                  If state <> 0 Then Exit Sub
+                                  Dim f = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible AndAlso x.Enabled AndAlso CBool(shown.GetValue(x)))
+                                  If f Is Nothing Then Exit Sub
+                                  state = 1
+                                  tick.Stop()   ' a busy queue would hold back the quit message
+                                  Try
+                                      act(f)
+                                  Catch ex As Exception
+                                      failure = ex   ' thrown here it would end in Mono's exception dialog
+                                  End Try
+                                  since = Stopwatch.StartNew
+                                  state = 2
+                              End Sub
+        Dim started = Stopwatch.StartNew
+        Dim quit As MethodInvoker = Sub() xplat.GetMethod("PostQuitMessage", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, {0})
+        Using watch As New Threading.Timer(Sub(x)
+                                               If Not hung AndAlso (state = 2 AndAlso since.Elapsed.TotalSeconds > 5 OrElse state = 0 AndAlso started.Elapsed.TotalSeconds > 60) Then
+                                                   hung = True
+                                                   owner.BeginInvoke(quit)
+                                               End If
+                                           End Sub, Nothing, 500, 500)
+            tick.Start()
+            Try
+                show()
+            Catch ex As Exception When hung
+            End Try
+            tick.Dispose()
+        End Using
+        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
+        Return Not hung AndAlso TakesInput(owner)
+    End Function
+
+    ' Answers the print dialog with OK (Mono's asks for a page range first).
+    Public Function PrintDialogOK() As EventHandler
+        Return AnsweringOnce(Of Form)(Sub(f)
+                                      If f.Text <> "Print" OrElse f.AcceptButton Is Nothing Then Exit Sub
+                                      For Each t In f.Controls.OfType(Of TextBox)()
+                                          t.Text = "1"
+                                      Next
+                                      CType(f.AcceptButton, Button).PerformClick()
+                                  End Sub)
+    End Function
+
+
+    ' Answers a modal dialog of type T from inside its loop; remove the handler afterwards.
+    Public Function Answering(Of T As Form)(ByVal answer As Action(Of T)) As EventHandler
+        Dim h As EventHandler = Sub(s, e)
+                                    For Each f In Application.OpenForms.OfType(Of T).Where(Function(x) x.Visible).ToList
+                                        answer(f)
+                                    Next
+                                End Sub
+        AddHandler Application.Idle, h
+        Return h
+    End Function
+
+    ' As Answering, but each form once: a box the answer shows runs its own loop, where the
+    ' handler would otherwise answer the same form again.
+    Public Function AnsweringOnce(Of T As Form)(ByVal answer As Action(Of T)) As EventHandler
+        Dim seen As New HashSet(Of Form)
+        Return Answering(Of T)(Sub(f)
+                                   If seen.Add(f) Then answer(f)
+                               End Sub)
+    End Function
+
+    ' The pages the till's preview form shows for a document: show opens it, the pages are read
+    ' once it is shown, then it is closed with Close Preview (or with its Print button when print).
+    ' Fails unless owner, the screen that opened it, takes input again.
+    Public Function PreviewPages(ByVal owner As Form, ByVal show As Action, Optional ByVal print As Boolean = False) As List(Of Drawing.Printing.PreviewPageInfo)
+        Dim pages As New List(Of Drawing.Printing.PreviewPageInfo)
+        Assert.True(EndsAndFreesOwner(Of DalvoRia.preview)(owner, show, Sub(f)
+                                                                           f.print_preview.Refresh()
+                                                                           Dim infos = GetType(PrintPreviewControl).GetField("page_infos", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f.print_preview)
+                                                                           If infos IsNot Nothing Then pages.AddRange(CType(infos, Drawing.Printing.PreviewPageInfo()).Select(Function(p) New Drawing.Printing.PreviewPageInfo(New Drawing.Bitmap(p.Image), p.PhysicalSize)))   ' copies: the next preview disposes these images
+                                                                           If print Then f.btn_print.PerformClick() Else f.btn_close.PerformClick()
+                                                                       End Sub), owner.Text & " takes no input after the preview")
+        Return pages
+    End Function
+
+    ' The newest PDF that CUPS-PDF (stubs/cups) wrote after since, waited for up to 30 s.
+    Public Function NewPdf(ByVal since As Date) As String
+        Dim home = File.ReadAllLines("/etc/passwd").First(Function(l) l.StartsWith(Environment.UserName & ":")).Split(":"c)(5)
+        Dim pdf As String = Path.Combine(home, "PDF")
+        Dim found As String = Nothing
+        Dim until = Now.AddSeconds(30)
+        While found Is Nothing And Now < until
+            Threading.Thread.Sleep(500)
+            If Directory.Exists(pdf) Then found = Directory.GetFiles(pdf, "*.pdf").FirstOrDefault(Function(f) File.GetLastWriteTime(f) > since)
+        End While
+        Assert.NotNull(found)
+        Threading.Thread.Sleep(500)
+        Return found
+    End Function
+End Module

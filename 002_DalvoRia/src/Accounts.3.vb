@@ -181,6 +181,7 @@ Partial Public Class accounts
                 'MultiTender form
                 If Me.Owner.Name = "MultiTender" Then
                     MultiTender.txt_acc_id.Text = txt_acc_no.Text
+                    Me.Close()
                     Me.Dispose()
                     Exit Sub
                 End If

@@ -87,6 +87,7 @@ Partial Public Class MultiTender
 
             terminal_screen.WriteSysLog("<PS> Payment END.")
             ' The form is disposed last, after every reset of terminal_screen has run.
+            Me.Close()
             Me.Dispose()
         Else
 

@@ -91,6 +91,7 @@ Partial Public Class MultiTender
                 Else
 
                     MsgBox("Unable to access database!  Please check network connection / server health." & vbCrLf & vbCrLf & ex.Message, MsgBoxStyle.Exclamation)
+                    Me.Close()
                     Me.Dispose()
                     Exit Sub
 

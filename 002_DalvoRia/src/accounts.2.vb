@@ -205,8 +205,8 @@ Partial Public Class accounts
                 MultiTender.txt_acc_id.Text = txt_acc_no.Text
             End If
         End If
-        ' Dispose closes the form. The account number must be copied to MultiTender before this
-        ' line.
+        ' The account number must be copied to MultiTender before the form closes.
+        Close()
         Dispose()
     End Sub
 

@@ -181,6 +181,8 @@ Partial Public Class accounts
                 Try
                     Dim answer As DialogResult = print_dialog_statement.ShowDialog()
                     If answer = Windows.Forms.DialogResult.OK Then
+                        ' A preview leaves its own print controller on the document.
+                        statement_document.PrintController = New Drawing.Printing.StandardPrintController
                         statement_document.Print()
                     End If
                 Catch ex As Exception
@@ -194,6 +196,8 @@ Partial Public Class accounts
         Try
             Dim answer As DialogResult = print_dialog_invoice.ShowDialog()
             If answer = DialogResult.OK Then
+                ' A preview leaves its own print controller on the document.
+                invoice_document.PrintController = New Drawing.Printing.StandardPrintController
                 invoice_document.Print()
             End If
         Catch ex As Exception
@@ -291,6 +295,7 @@ Partial Public Class accounts
             Else
                 'Corrupted data!!!
                 MsgBox("Product details are invalid for this transaction!", MsgBoxStyle.Exclamation)
+                Close()
                 Dispose()
                 Exit Sub
             End If

@@ -55,10 +55,15 @@ Public Class admin_screen
             grid_ud.DataSource = ds.Tables("ud_settings")
             grid_hq.DataSource = ds.Tables("hq_settings")
             grid_sync.DataSource = ds.Tables("sync_settings")
-            cb_department.DataSource = ds.Tables("departments")
+            ' The settings pages hold one row each.
+            For Each g As DataGridView In New DataGridView() {grid_company, grid_general, grid_hardware, grid_smtp, grid_hq, grid_sync}
+                g.AllowUserToAddRows = False
+            Next
+            ' Views of their own, so that the Departments and Suppliers grids do not move the combos.
+            cb_department.DataSource = New DataView(ds.Tables("departments"))
             cb_department.DisplayMember = "department_name"
             cb_department.ValueMember = "department_id"
-            cb_supplier.DataSource = ds.Tables("suppliers")
+            cb_supplier.DataSource = New DataView(ds.Tables("suppliers"))
             cb_supplier.DisplayMember = "supplier_name"
             cb_supplier.ValueMember = "supplier_id"
             cb_ud_set.DataSource = ds.Tables("ud_settings")
@@ -160,10 +165,9 @@ Public Class admin_screen
             End If
         End If
         txt_cost.Text = shown(r("item_cost_incvat"))
-        cb_department.SelectedValue = r("item_department")
-        If shown(r("item_department")) = "" Then cb_department.SelectedIndex = -1
-        cb_supplier.SelectedValue = r("item_supplier")
-        If shown(r("item_supplier")) = "" Then cb_supplier.SelectedIndex = -1
+        ' SelectedValue matches by type: item_department is a SMALLINT, department_id is not.
+        If shown(r("item_department")) = "" Then select_none(cb_department) Else cb_department.SelectedValue = CInt(r("item_department"))
+        If shown(r("item_supplier")) = "" Then select_none(cb_supplier) Else cb_supplier.SelectedValue = r("item_supplier")
         txt_supplier_code.Text = shown(r("item_supplier_code"))
         check_track_level.Checked = (r("track_level") = True)
         txt_stock_level.Text = shown(r("item_stock_level"))
@@ -178,9 +182,17 @@ Public Class admin_screen
         For Each t As TextBox In New TextBox() {txt_description, txt_price, txt_retail, txt_tax_rate, txt_cost, txt_supplier_code, txt_stock_level, txt_reorder, txt_high_level, txt_box_code, txt_box_quantity}
             t.Clear()
         Next
-        cb_department.SelectedIndex = -1
-        cb_supplier.SelectedIndex = -1
+        select_none(cb_department)
+        select_none(cb_supplier)
         check_track_level.Checked = False
+    End Sub
+
+    ''' <summary>
+    ''' Under Mono a bound combo set to -1 from another row first lands on row 0, so -1 is set twice.
+    ''' </summary>
+    Private Shared Sub select_none(ByVal cb As ComboBox)
+        cb.SelectedIndex = -1
+        cb.SelectedIndex = -1
     End Sub
 
     ''' <summary>
@@ -379,6 +391,10 @@ Public Class admin_screen
 
     Private Sub save_table(ByVal table As String)
         Me.BindingContext(ds.Tables(table)).EndCurrentEdit()
+        ' A grid's new row, entered and left empty, is not a row the user filled in.
+        For Each r As DataRow In ds.Tables(table).Select("", "", DataViewRowState.Added)
+            If r.Table.Columns.Cast(Of DataColumn).All(Function(c) c.AutoIncrement OrElse IsDBNull(r(c))) Then r.Delete()
+        Next
         Dim builder As New OleDbCommandBuilder(adapters(table))
         adapters(table).Update(ds, table)
     End Sub

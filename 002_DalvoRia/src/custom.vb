@@ -19,6 +19,7 @@ Public Class custom
     Dim TransTable As New DataTable
 
     Private Sub btn_exit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_exit.Click
+        Me.Close()
         Me.Dispose()
     End Sub
 
@@ -119,6 +120,7 @@ Public Class custom
                 txt_3.Text = TransTable.Rows(0)("transaction_custom_3")
             Else
                 MsgBox("Error finding custom data for this transaction!", MsgBoxStyle.Exclamation)
+                Me.Close()
                 Me.Dispose()
             End If
         Else
@@ -157,6 +159,7 @@ Public Class custom
         End If
 
         MsgBox("Custom transaction information saved!", MsgBoxStyle.Information)
+        Me.Close()
         Me.Dispose()
 
     End Sub

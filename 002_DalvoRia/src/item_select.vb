@@ -101,6 +101,7 @@ Public Class item_select
         ' stays open for further items.
         If terminal_screen.ds.Tables("settings").Rows(0).Item("ud_auto_close") = True Then
             terminal_screen.txt_input.Clear()
+            Me.Close()
             Me.Dispose()
         End If
 
@@ -109,6 +110,7 @@ Public Class item_select
     Private Sub btn_cancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_cancel.Click
 
         terminal_screen.txt_input.Clear()
+        Me.Close()
         Me.Dispose()
 
     End Sub

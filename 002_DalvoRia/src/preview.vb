@@ -7,6 +7,7 @@ Public Class preview
     Public Shared calling_form As Form
     Public Shared print_now As Boolean = False
     Private Sub btn_close_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_close.Click
+        Me.Close()
         Me.Dispose()
     End Sub
 
@@ -16,6 +17,9 @@ Public Class preview
     ''' </summary>
     Private Sub preview_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.WindowState = FormWindowState.Maximized
+        ' Each preview renders the document afresh through the control's own print controller.
+        print_preview.Document.PrintController = Nothing
+        print_preview.InvalidatePreview()
 
         ' A landscape page lies on its side, so the paper height is its on-screen width.
         If print_preview.Document.DefaultPageSettings.Landscape = True Then

@@ -167,6 +167,9 @@ Partial Public Class reports
         'Ensure that when we load, it shows a sort of nice "to full" order option
         'As opposed to 1 item.
         cb_restock.SelectedIndex = cb_restock.FindStringExact("To Full Inventory")
+        For Each place In designer_places
+            place.Key.Location = place.Value
+        Next
         Me.WindowState = FormWindowState.Maximized
 
         btn_print_receipt.Enabled = False

@@ -187,6 +187,8 @@ Partial Public Class reports
         Try
             Dim dr As DialogResult = PrintDialog.ShowDialog
             If dr = Windows.Forms.DialogResult.OK Then
+                ' A preview leaves its own print controller on the document.
+                PrintDocument.PrintController = New Drawing.Printing.StandardPrintController
                 PrintDocument.Print()
             End If
         Catch ex As Exception

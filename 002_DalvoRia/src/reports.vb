@@ -88,8 +88,19 @@ Partial Public Class reports
     ''' InitializeComponent must run before any other code, because the designer controls below are
     ''' Nothing until it creates them.
     ''' </summary>
+    ''' <summary>
+    ''' Where the designer placed the tab pages' controls. Mono anchors them against the pages'
+    ''' first, smaller size, so Load places them again once the pages have their own.
+    ''' </summary>
+    Private ReadOnly designer_places As New Dictionary(Of Control, Point)
+
     Public Sub New()
         InitializeComponent()
+        For Each page As TabPage In TabControl1.TabPages
+            For Each c As Control In page.Controls
+                designer_places(c) = c.Location
+            Next
+        Next
     End Sub
 
     'Form overrides dispose to clean up the component list.

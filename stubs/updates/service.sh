@@ -11,7 +11,7 @@ updates_service_start() {
     grep -q "ssh.updates-vendor.example" /etc/hosts ||
         echo "127.0.0.1 ssh.updates-vendor.example vendor-server.example" >> /etc/hosts
     odbcinst -q -d -n "MySQL ODBC 3.51 Driver" >/dev/null 2>&1 ||
-        printf '[MySQL ODBC 3.51 Driver]\nDriver=/usr/lib/x86_64-linux-gnu/odbc/libmaodbc.so\n' |
+        printf '[MySQL ODBC 3.51 Driver]\nDriver=%s\n' "$(dpkg -L odbc-mariadb | grep -m1 '/libmaodbc\.so$')" |
         odbcinst -i -d -r >/dev/null
     mariadb-admin ping >/dev/null 2>&1 || service mariadb start >/dev/null
     mariadb < "$UPDATES_DIR/updates.sql"

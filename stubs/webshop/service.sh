@@ -7,7 +7,7 @@ WEBSHOP_DIR="$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)"
 
 webshop_service_start() {
     odbcinst -q -d -n "MySQL ODBC 3.51 Driver" >/dev/null 2>&1 ||
-        printf '[MySQL ODBC 3.51 Driver]\nDriver=/usr/lib/x86_64-linux-gnu/odbc/libmaodbc.so\n' |
+        printf '[MySQL ODBC 3.51 Driver]\nDriver=%s\n' "$(dpkg -L odbc-mariadb | grep -m1 '/libmaodbc\.so$')" |
         odbcinst -i -d -r >/dev/null
     mariadb-admin ping >/dev/null 2>&1 || service mariadb start >/dev/null
     mariadb < "$WEBSHOP_DIR/webshop.sql"

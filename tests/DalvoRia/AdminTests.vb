@@ -100,6 +100,39 @@ Public Class AdminTests
         Assert.ThrowsAny(Of Exception)(Function() Stored("stock", "item_id", "A100"))
     End Sub
 
+    ' An item edited and saved keeps its department and supplier, whichever row the Departments
+    ' grid is on; a new item saved without them has none.
+    <Fact>
+    Public Sub Item_keeps_its_department_and_supplier_and_a_new_one_has_none()
+        Till.Sql("E", "INSERT INTO departments (department_id, department_name) VALUES (1, 'Food'), (2, 'Drink')")
+        Till.Sql("E", "INSERT INTO suppliers (supplier_id, supplier_name) VALUES (1, 'Acme'), (2, 'Brewco')")
+        admin.load_data()
+        admin.btn_new_item.PerformClick()
+        admin.txt_code.Text = "D1"
+        admin.txt_description.Text = "Ale"
+        admin.cb_department.SelectedValue = 2
+        admin.cb_supplier.SelectedValue = 2
+        admin.btn_save_item.PerformClick()
+        For Each description In {"Pale ale", "Bitter"}
+            Enter(admin, "txt_code_KeyPress", admin.txt_code, "D1")
+            admin.txt_description.Text = description
+            admin.btn_save_item.PerformClick()
+        Next
+        Assert.Equal(2, CInt(Stored("stock", "item_id", "D1")("item_department")))
+        Assert.Equal(2, CInt(Stored("stock", "item_id", "D1")("item_supplier")))
+        admin.TabControl1.SelectedTab = admin.grid_departments.Parent
+        Application.DoEvents()
+        admin.grid_departments.CurrentCell = admin.grid_departments.Rows(0).Cells("department_name")
+        Assert.Equal(2, CInt(admin.cb_department.SelectedValue))
+
+        admin.btn_new_item.PerformClick()
+        admin.txt_code.Text = "N1"
+        admin.txt_description.Text = "Loose item"
+        admin.btn_save_item.PerformClick()
+        Assert.Equal(-1, CInt(Stored("stock", "item_id", "N1")("item_department")))
+        Assert.Equal(-1, CInt(Stored("stock", "item_id", "N1")("item_supplier")))
+    End Sub
+
     <Fact>
     Public Sub Editor_refuses_a_barcode_already_in_use()
         AddItem("A1", "777", "1.00")
@@ -344,6 +377,29 @@ Public Class AdminTests
         Assert.Equal("12", terminal_screen.CustomText1)
     End Sub
 
+    ' Each grid's new row (marked *) entered and left empty, then Save Settings, three times: the
+    ' settings tables keep their one row and the lists only the rows filled in.
+    <Fact>
+    Public Sub Save_settings_keeps_only_the_rows_filled_in()
+        admin.ds.Tables("suppliers").Rows.Add()("supplier_name") = "Acme"
+        For i = 1 To 3
+            For Each g In {admin.grid_company, admin.grid_general, admin.grid_hardware, admin.grid_smtp, admin.grid_suppliers, admin.grid_departments, admin.grid_users, admin.grid_ud, admin.grid_hq, admin.grid_sync}
+                admin.TabControl1.SelectedTab = g.Parent
+                Application.DoEvents()
+                If g.NewRowIndex > -1 Then g.CurrentCell = g.Rows(g.NewRowIndex).Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
+                Application.DoEvents()
+            Next
+            admin.btn_save_settings.PerformClick()
+        Next
+        admin.load_data()
+        For Each t In {"settings", "smtp_settings", "hq_settings", "sync_settings"}
+            Assert.Equal(1, admin.ds.Tables(t).Rows.Count)
+        Next
+        Assert.Equal(5, admin.ds.Tables("ud_settings").Rows.Count)
+        Assert.Equal(0, admin.ds.Tables("departments").Rows.Count + admin.ds.Tables("users").Rows.Count)
+        Assert.Equal("Acme", Assert.Single(admin.ds.Tables("suppliers").Rows.Cast(Of DataRow))("supplier_name"))
+    End Sub
+
     <Fact>
     Public Sub Settings_pages_store_smtp_user_password_and_receipt_type()
         admin.ds.Tables("smtp_settings").Rows(0)("server_address") = "127.0.0.1"
@@ -435,32 +491,6 @@ Public Class AdminTests
         admin.btn_save_settings.PerformClick()
     End Sub
 
-    ' Answers the print dialog with OK (Mono's asks for a page range first).
-    Private Shared Function PrintDialogOK() As EventHandler
-        Return AnsweringOnce(Of Form)(Sub(f)
-                                      If f.Text <> "Print" OrElse f.AcceptButton Is Nothing Then Exit Sub
-                                      For Each t In f.Controls.OfType(Of TextBox)()
-                                          t.Text = "1"
-                                      Next
-                                      CType(f.AcceptButton, Button).PerformClick()
-                                  End Sub)
-    End Function
-
-    ' Pages the preview form rendered for a document, read as it is shown, then closed.
-    Private Shared Function PreviewPages(ByVal show As Action) As List(Of Drawing.Printing.PreviewPageInfo)
-        Dim pages As New List(Of Drawing.Printing.PreviewPageInfo)
-        Dim h = AnsweringOnce(Of preview)(Sub(f)
-                                          f.print_preview.Refresh()
-                                          Dim infos = GetType(PrintPreviewControl).GetField("page_infos", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f.print_preview)
-                                          If infos Is Nothing Then Exit Sub
-                                          pages.AddRange(CType(infos, Drawing.Printing.PreviewPageInfo()))
-                                          f.Close()   ' the window's close box
-                                      End Sub)
-        show()
-        RemoveHandler Application.Idle, h
-        Return pages
-    End Function
-
     Private Shared Function RedPixels(ByVal page As Drawing.Printing.PreviewPageInfo) As Integer
         Using bmp As New Drawing.Bitmap(page.Image)
             For y = 0 To bmp.Height \ 4 Step 2
@@ -472,21 +502,22 @@ Public Class AdminTests
         End Using
     End Function
 
+    ' Previewed, printed, then previewed again: each preview draws the invoice page.
     <Fact>
     Public Sub Invoice_previewed_and_printed_with_the_logo_from_the_company_page()
         SaveLogo()
         Dim acc = InvoicedAccount()
         Assert.True(acc.btn_preview.Enabled)
-        Dim pages = PreviewPages(Sub() acc.btn_preview.PerformClick())
-        Assert.Single(pages)
-        Assert.True(RedPixels(pages(0)) > 50, "logo not drawn")
+        Assert.Single(PreviewPages(acc, Sub() acc.btn_preview.PerformClick()))
 
-        Dim printer As New Drawing.Printing.PreviewPrintController
-        acc.invoice_document.PrintController = printer
+        Dim start = Now.AddSeconds(-1)
         Dim h = PrintDialogOK()
         acc.btn_print.PerformClick()
         RemoveHandler Application.Idle, h
-        Assert.Single(printer.GetPreviewPageInfo())
+        Assert.Matches("/Type\s*/Pages[^>]*/Count 1\b", File.ReadAllText(NewPdf(start)))
+        Dim pages = PreviewPages(acc, Sub() acc.btn_preview.PerformClick())
+        Assert.Single(pages)
+        Assert.True(RedPixels(pages(0)) > 50, "logo not drawn")
         Assert.DoesNotContain(closer.Texts, Function(t) t.Contains("logo"))
         acc.Dispose()
     End Sub
@@ -501,38 +532,20 @@ Public Class AdminTests
                                                          f.dtp_end.Value = Today
                                                          f.OK_Button.PerformClick()
                                                      End Sub)
-        Dim pages = PreviewPages(Sub() acc.btn_statement_preview.PerformClick())
+        Dim pages = PreviewPages(acc, Sub() acc.btn_statement_preview.PerformClick())
         RemoveHandler Application.Idle, h
         Assert.Single(pages)
 
-        Dim printer As New Drawing.Printing.PreviewPrintController
-        acc.statement_document.PrintController = printer
+        Dim start = Now.AddSeconds(-1)
         inputs.Replies.Enqueue("30")
         h = PrintDialogOK()
         acc.btn_statement_print.PerformClick()
         RemoveHandler Application.Idle, h
-        Assert.Single(printer.GetPreviewPageInfo())
+        Assert.Matches("/Type\s*/Pages[^>]*/Count 1\b", File.ReadAllText(NewPdf(start)))
         Assert.Equal(Today.AddDays(-30), prompt.StartDate)
         Assert.DoesNotContain(closer.Texts, Function(t) t.Contains("No transactions") Or t.Contains("not available"))
         acc.Dispose()
         prompt.Dispose()
-    End Sub
-
-    <Fact>
-    Public Sub Account_picker_hands_the_chosen_account_to_the_payment_screen()
-        InvoicedAccount().Dispose()
-        Dim mt = Global.DalvoRia.My.MyProject.Forms.MultiTender
-        Dim save_shown As Boolean = True
-        Dim h = AnsweringOnce(Of accounts)(Sub(f)
-                                           save_shown = f.btn_save.Visible
-                                           f.lv_business.Items(0).Selected = True
-                                           f.btn_exit.PerformClick()
-                                       End Sub)
-        Run(mt, "btn_account_lookup_Click", mt, EventArgs.Empty)
-        RemoveHandler Application.Idle, h
-        Assert.False(save_shown)
-        Assert.Equal("1", mt.txt_acc_id.Text)
-        mt.Dispose()
     End Sub
 
     ' A saved till sale, shown in the transaction detail opened from the sales report.
@@ -569,45 +582,17 @@ Public Class AdminTests
 
     <Fact>
     Public Sub Saved_transaction_A4_receipt_reprinted_from_its_detail()
-        Dim home = File.ReadAllLines("/etc/passwd").First(Function(l) l.StartsWith(Environment.UserName & ":")).Split(":"c)(5)
-        Dim pdf As String = Path.Combine(home, "PDF")   ' CUPS-PDF's folder (stubs/cups)
         Dim start = Now.AddSeconds(-1)
         Dim id As Integer
         Dim detail = SavedSaleDetail(id)
         detail.btn_reprint.PerformClick()
         Assert.DoesNotContain(closer.Texts, Function(t) t.Contains("receipt"))
-        Dim found As String = Nothing
-        Dim until = Now.AddSeconds(30)
-        While found Is Nothing And Now < until
-            Threading.Thread.Sleep(500)
-            If Directory.Exists(pdf) Then found = Directory.GetFiles(pdf, "*.pdf").FirstOrDefault(Function(f) File.GetLastWriteTime(f) > start)
-        End While
-        Assert.NotNull(found)
-        Threading.Thread.Sleep(500)
+        Dim found = NewPdf(start)
         Assert.Matches("/Type\s*/Pages[^>]*/Count 1\b", File.ReadAllText(found))
         detail.Close()
         Global.DalvoRia.My.MyProject.Forms.reports.Dispose()
     End Sub
 
-    ' Answers a modal dialog of type T from inside its loop; remove the handler afterwards.
-    Private Shared Function Answering(Of T As Form)(ByVal answer As Action(Of T)) As EventHandler
-        Dim h As EventHandler = Sub(s, e)
-                                    For Each f In Application.OpenForms.OfType(Of T).Where(Function(x) x.Visible).ToList
-                                        answer(f)
-                                    Next
-                                End Sub
-        AddHandler Application.Idle, h
-        Return h
-    End Function
-
-    ' As Answering, but each form once: a box the answer shows runs its own loop, where the
-    ' handler would otherwise answer the same form again.
-    Private Shared Function AnsweringOnce(Of T As Form)(ByVal answer As Action(Of T)) As EventHandler
-        Dim seen As New HashSet(Of Form)
-        Return Answering(Of T)(Sub(f)
-                                   If seen.Add(f) Then answer(f)
-                               End Sub)
-    End Function
 End Class
 
 ' Answers VB InputBox prompts (under Mono a plain Form holding a TextBox) with the queued texts,

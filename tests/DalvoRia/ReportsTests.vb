@@ -13,6 +13,9 @@ Public Class ReportsTests
 
     Public Sub New()
         Till.Install(folder, closer)
+        Dim logo = Path.Combine(folder.Dir, "logo.png")   ' the report pages start with it
+        Call New Drawing.Bitmap(40, 40).Save(logo, Drawing.Imaging.ImageFormat.Png)
+        Till.Sql("S", "UPDATE settings SET logo_path = ?", logo)
         Till.Sql("S", "UPDATE settings SET till_vat_inclusive = 1, tax_label = 'VAT', custom_pay_name_1 = '-1', custom_field_name_1 = '-1', custom_field_name_2 = '-1', custom_field_name_3 = '-1', rs232_enable = 1, opos_printer_enable = 1, opos_printer_id = '-1', autocut_enable = 0")
         Till.Sql("E", "INSERT INTO departments (department_id, department_name) VALUES (1, 'Food'), (2, 'Drink')")
         Till.Sql("E", "INSERT INTO suppliers (supplier_id, supplier_name) VALUES (1, 'Acme')")
@@ -205,6 +208,41 @@ Public Class ReportsTests
         Assert.Equal("25.00", Cell(0, "Balance"))
         Assert.Equal(String.Format("{0:c}", 25D), Cell(-1, "Balance"))
     End Sub
+
+    ' Each tab's Run Report button, and the purchase-order button, lies on its page, where the mouse reaches it.
+    <Fact>
+    Public Sub Report_buttons_lie_on_their_tab_pages()
+        For Each b In {r.btn_till, r.btn_reorder, r.btn_po, r.btn_stats, r.btn_stock_list, r.btn_account_balance, r.btn_run_dept}
+            Assert.True(b.Parent.ClientRectangle.Contains(b.Bounds), b.Name & " at " & b.Bounds.ToString)
+        Next
+    End Sub
+
+    ' A preview printed from its Print button sends the job to the printer; the next preview shows
+    ' the report run since, and Close Preview gives the Reports screen back.
+    <Fact>
+    Public Sub Preview_prints_then_shows_the_next_report_run()
+        Dim start = Now.AddSeconds(-1)
+        Tab(5)
+        r.dept_to.Value = day.AddHours(23)
+        r.btn_run_dept.PerformClick()
+        Dim h = PrintDialogOK()
+        Dim departments = Assert.Single(PreviewPages(r, Sub() r.btn_preview.PerformClick(), True))
+        RemoveHandler Application.Idle, h
+        preview.print_now = False
+        NewPdf(start)
+        Tab(0)
+        r.till_date_to.Value = day.AddHours(23)
+        r.btn_till.PerformClick()
+        Dim sales = Assert.Single(PreviewPages(r, Sub() r.btn_preview.PerformClick()))
+        Assert.NotEqual(Pixels(departments), Pixels(sales))
+    End Sub
+
+    Private Shared Function Pixels(ByVal page As Drawing.Printing.PreviewPageInfo) As String
+        Using m As New MemoryStream
+            page.Image.Save(m, Drawing.Imaging.ImageFormat.Png)
+            Return Convert.ToBase64String(m.ToArray)
+        End Using
+    End Function
 
     <Fact>
     Public Sub Department_sales_units_and_revenue()

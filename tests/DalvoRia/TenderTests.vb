@@ -120,13 +120,18 @@ Public Class TenderTests
             Dim text = mt.lab_instructions.Text
             If text <> answered And text.ToLower.Contains("press 'complete sale'") Then
                 answered = text
-                GetType(ToolStripItem).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(item, {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
-                wait(800)
-                GetType(ToolStripItem).GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(item, {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+                hold(item)
             End If
             wait(50)
         Loop
         Assert.True(mt.IsDisposed, "sale not completed: " & String.Join(" | ", closer.Texts.Skip(closer.Texts.Count - 2)) & " / " & mt.lab_instructions.Text)
+    End Sub
+
+    ' Complete Sale pressed and held, as the steps that ask for it need.
+    Private Shared Sub hold(ByVal item As ToolStripItem)
+        GetType(ToolStripItem).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(item, {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+        wait(800)
+        GetType(ToolStripItem).GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(item, {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
     End Sub
 
     Private Shared Sub wait(ByVal ms As Integer)
@@ -189,6 +194,24 @@ Public Class TenderTests
         Assert.Equal(9, CInt(query("epos-db.mdb", "SELECT item_stock_level FROM stock WHERE item_id = 'T10'").Rows(0)(0)))
         Assert.Equal(60D, float_value())
         Assert.Equal(0, terminal_screen.checkout.Rows.Count)
+    End Sub
+
+    ' Complete Transaction on the till opens the payment screen as a dialog; once a sale is
+    ' completed the till takes input for the next one.
+    <Fact>
+    Public Sub Two_sales_in_a_row_from_the_till()
+        For Each barcode In {"1010", "1040"}
+            sell(barcode)
+            Assert.True(EndsAndFreesOwner(Of MultiTender)(till, Sub() GetType(terminal_screen).GetMethod("btn_complete_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(till, {till.btn_complete, EventArgs.Empty}),
+                                                          Sub(f)
+                                                              mt = f
+                                                              tap(mt.btn_cash)
+                                                              tap(mt.btn_exact)
+                                                              mt.btn_confirm.PerformClick()
+                                                              hold(mt.btn_confirm)   ' the sale then ends in the dialog's own loop, as on the screen
+                                                          End Sub), "the till takes no input after the sale")
+        Next
+        Assert.Equal(2, query("epos-db.mdb", "SELECT * FROM transactions").Rows.Count)
     End Sub
 
     <Fact>
@@ -299,6 +322,28 @@ Public Class TenderTests
         Assert.Equal(1, ledger.Rows.Count)
         Assert.Equal(40D, CDec(ledger.Rows(0)("customer_balance")))
         Assert.Contains("Account=40.00", CStr(last_transaction()("transaction_payment_type")))
+    End Sub
+
+    ' The account picked in the lookup from the payment screen comes back to it, which takes input
+    ' again, and the sale goes on that account.
+    <Fact>
+    Public Sub Account_looked_up_from_the_payment_screen_takes_the_sale()
+        add_customer(1001, 100, False)
+        sell("1040")
+        pay()
+        tap(mt.btn_account)
+        Dim save_shown As Boolean = True
+        Assert.True(EndsAndFreesOwner(Of accounts)(mt, Sub() mt.btn_account_lookup.PerformClick(), Sub(f)
+                                                                                                     save_shown = f.btn_save.Visible
+                                                                                                     f.lv_individual.Items(0).Selected = True
+                                                                                                     f.btn_exit.PerformClick()
+                                                                                                 End Sub), "the payment screen takes no input after the lookup")
+        Assert.False(save_shown)
+        Assert.Equal("1001", mt.txt_acc_id.Text)
+        tap(mt.btn_ok)
+        tap(mt.btn_exact)
+        complete()
+        Assert.Equal(40D, CDec(query("epos-db.mdb", "SELECT customer_balance FROM accounts WHERE customer_acc_number = 1001").Rows(0)(0)))
     End Sub
 
     <Fact>

@@ -251,14 +251,12 @@ Public Class TillTests
         item("item_udkey") = set_id & ".3.1.0"
         terminal_screen.ud_items = terminal_screen.ds.Tables("stock").Select("item_udkey <> '-1'")
         Dim picked As String = Nothing
-        Using on_form(Of item_select)(Sub(f)
-                                         Dim b = f.Controls.OfType(Of Button).First(Function(x) "E1".Equals(x.Tag))
-                                         picked = b.Text
-                                         b.PerformClick()
-                                         If Not f.IsDisposed Then f.btn_cancel.PerformClick()
-                                     End Sub)
-            fire("btn_ud_Click", till.btn_ud3)
-        End Using
+        Assert.True(EndsAndFreesOwner(Of item_select)(till, Sub() fire("btn_ud_Click", till.btn_ud3), Sub(f)
+                                                                                                       Dim b = f.Controls.OfType(Of Button).First(Function(x) "E1".Equals(x.Tag))
+                                                                                                       picked = b.Text
+                                                                                                       b.PerformClick()
+                                                                                                       If Not f.IsDisposed Then f.btn_cancel.PerformClick()
+                                                                                                   End Sub), "the till takes no input after the item list")
         Assert.Equal("Item E1", picked)
         Assert.Equal(1D, line("E1")("quantity"))
         fire("btn_ud_Click", till.btn_ud4)

@@ -1,16 +1,10 @@
-Imports System.Configuration.Install
-
-' The installer's job, run as its setup host runs it: Mono's installutil can neither pass
-' INSTALL_DIR nor set Context, so RunInstaller does the host's part.
+' The installer's job, run as its setup host runs it, through the example beside 001.
 Public Class InstallerTests
 
     Private ReadOnly old_db As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "CaldeRa Apps", "DalvoRia", "Database")
 
     Private Shared Sub RunInstaller(ByVal dir As String)
-        Dim inst As New EEPostInstall.Installer1
-        inst.Context = New InstallContext()
-        inst.Context.Parameters("INSTALL_DIR") = dir & Path.DirectorySeparatorChar
-        inst.Install(New Hashtable)
+        Global.PostInstall.PostInstall.Main({dir})
     End Sub
 
     <Fact>
