@@ -59,7 +59,7 @@ Public Class admin_screen
             For Each g As DataGridView In New DataGridView() {grid_company, grid_general, grid_hardware, grid_smtp, grid_hq, grid_sync}
                 g.AllowUserToAddRows = False
             Next
-            ' Views of their own, so that the Departments and Suppliers grids do not move the combos.
+            ' Views of their own: a combo and its list's grid would otherwise move each other's row.
             cb_department.DataSource = New DataView(ds.Tables("departments"))
             cb_department.DisplayMember = "department_name"
             cb_department.ValueMember = "department_id"
@@ -391,12 +391,9 @@ Public Class admin_screen
 
     Private Sub save_table(ByVal table As String)
         Me.BindingContext(ds.Tables(table)).EndCurrentEdit()
-        ' A grid's new row, entered and left empty, is not a row the user filled in.
-        For Each r As DataRow In ds.Tables(table).Select("", "", DataViewRowState.Added)
-            If r.Table.Columns.Cast(Of DataColumn).All(Function(c) c.AutoIncrement OrElse IsDBNull(r(c))) Then r.Delete()
-        Next
         Dim builder As New OleDbCommandBuilder(adapters(table))
-        adapters(table).Update(ds, table)
+        ' A grid's new row, entered and left empty, is not a row the user filled in, and is not saved.
+        adapters(table).Update(ds.Tables(table).Rows.Cast(Of DataRow).Where(Function(r) r.RowState <> DataRowState.Added OrElse r.Table.Columns.Cast(Of DataColumn).Any(Function(c) Not c.AutoIncrement AndAlso r(c).ToString <> "")).ToArray)
     End Sub
 
     Private Sub btn_save_settings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_save_settings.Click

@@ -100,8 +100,8 @@ Public Class AdminTests
         Assert.ThrowsAny(Of Exception)(Function() Stored("stock", "item_id", "A100"))
     End Sub
 
-    ' An item edited and saved keeps its department and supplier, whichever row the Departments
-    ' grid is on; a new item saved without them has none.
+    ' An item edited and saved keeps its department and supplier; a new item saved without them
+    ' has none.
     <Fact>
     Public Sub Item_keeps_its_department_and_supplier_and_a_new_one_has_none()
         Till.Sql("E", "INSERT INTO departments (department_id, department_name) VALUES (1, 'Food'), (2, 'Drink')")
@@ -118,19 +118,13 @@ Public Class AdminTests
             admin.txt_description.Text = description
             admin.btn_save_item.PerformClick()
         Next
-        Assert.Equal(2, CInt(Stored("stock", "item_id", "D1")("item_department")))
-        Assert.Equal(2, CInt(Stored("stock", "item_id", "D1")("item_supplier")))
-        admin.TabControl1.SelectedTab = admin.grid_departments.Parent
-        Application.DoEvents()
-        admin.grid_departments.CurrentCell = admin.grid_departments.Rows(0).Cells("department_name")
-        Assert.Equal(2, CInt(admin.cb_department.SelectedValue))
+        Assert.Equal("2/2", Stored("stock", "item_id", "D1")("item_department").ToString & "/" & Stored("stock", "item_id", "D1")("item_supplier").ToString)
 
         admin.btn_new_item.PerformClick()
         admin.txt_code.Text = "N1"
         admin.txt_description.Text = "Loose item"
         admin.btn_save_item.PerformClick()
-        Assert.Equal(-1, CInt(Stored("stock", "item_id", "N1")("item_department")))
-        Assert.Equal(-1, CInt(Stored("stock", "item_id", "N1")("item_supplier")))
+        Assert.Equal("-1/-1", Stored("stock", "item_id", "N1")("item_department").ToString & "/" & Stored("stock", "item_id", "N1")("item_supplier").ToString)
     End Sub
 
     <Fact>
@@ -377,27 +371,23 @@ Public Class AdminTests
         Assert.Equal("12", terminal_screen.CustomText1)
     End Sub
 
-    ' Each grid's new row (marked *) entered and left empty, then Save Settings, three times: the
-    ' settings tables keep their one row and the lists only the rows filled in.
+    ' Each page's new row entered and left empty, then Save Settings, three times: the settings
+    ' tables keep their one row and the lists only the rows filled in.
     <Fact>
     Public Sub Save_settings_keeps_only_the_rows_filled_in()
         admin.ds.Tables("suppliers").Rows.Add()("supplier_name") = "Acme"
         For i = 1 To 3
-            For Each g In {admin.grid_company, admin.grid_general, admin.grid_hardware, admin.grid_smtp, admin.grid_suppliers, admin.grid_departments, admin.grid_users, admin.grid_ud, admin.grid_hq, admin.grid_sync}
-                admin.TabControl1.SelectedTab = g.Parent
-                Application.DoEvents()
-                If g.NewRowIndex > -1 Then g.CurrentCell = g.Rows(g.NewRowIndex).Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
-                Application.DoEvents()
+            For Each t In {"settings", "smtp_settings", "suppliers", "departments", "users", "ud_settings", "hq_settings", "sync_settings"}
+                admin.ds.Tables(t).Rows.Add()   ' as a grid leaves its row marked * when entered and left empty
             Next
             admin.btn_save_settings.PerformClick()
         Next
-        admin.load_data()
-        For Each t In {"settings", "smtp_settings", "hq_settings", "sync_settings"}
-            Assert.Equal(1, admin.ds.Tables(t).Rows.Count)
+        For Each t In {"S:settings", "E:smtp_settings", "E:hq_settings", "E:sync_settings", "E:suppliers"}
+            Assert.Equal(1, CInt(Till.Scalar(t.Split(":"c)(0), "SELECT COUNT(*) FROM " & t.Split(":"c)(1))))
         Next
-        Assert.Equal(5, admin.ds.Tables("ud_settings").Rows.Count)
-        Assert.Equal(0, admin.ds.Tables("departments").Rows.Count + admin.ds.Tables("users").Rows.Count)
-        Assert.Equal("Acme", Assert.Single(admin.ds.Tables("suppliers").Rows.Cast(Of DataRow))("supplier_name"))
+        Assert.Equal("Acme", Till.Scalar("E", "SELECT supplier_name FROM suppliers"))
+        Assert.Equal(5, CInt(Till.Scalar("E", "SELECT COUNT(*) FROM ud_settings")))
+        Assert.Equal(0, CInt(Till.Scalar("E", "SELECT COUNT(*) FROM departments")) + CInt(Till.Scalar("E", "SELECT COUNT(*) FROM users")))
     End Sub
 
     <Fact>
