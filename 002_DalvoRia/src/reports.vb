@@ -85,15 +85,15 @@ Partial Public Class reports
     Dim TotalHistoryTable As New SortedDictionary(Of Decimal, Decimal)
 
     ''' <summary>
-    ''' InitializeComponent must run before any other code, because the designer controls below are
-    ''' Nothing until it creates them.
-    ''' </summary>
-    ''' <summary>
     ''' Where the designer placed the tab pages' controls. Mono anchors them against the pages'
     ''' first, smaller size, so Load places them again once the pages have their own.
     ''' </summary>
     Private ReadOnly designer_places As New Dictionary(Of Control, Point)
 
+    ''' <summary>
+    ''' InitializeComponent must run before any other code, because the designer controls below are
+    ''' Nothing until it creates them.
+    ''' </summary>
     Public Sub New()
         InitializeComponent()
         For Each page As TabPage In TabControl1.TabPages
