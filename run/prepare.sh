@@ -4,12 +4,13 @@
 # Logs, Working, Updates, Old, CSV and the exes side by side; writes the registry values "path"
 # (trailing separator) and "epos_version" under HKLM\SOFTWARE\CaldeRa Applications\DalvoRia in
 # Mono's file registry ($MONO_REGISTRY_PATH, default <install folder>/registry); sets the
-# environment the programs expect (stubs/bin on PATH, MONO_IOMAP=all, en-GB, a display).
+# environment the programs expect (stubs/bin on PATH, MONO_IOMAP=all, en-GB, the forms' font
+# through run/fonts.conf, a display).
 set -euo pipefail
 root="$(cd "$(dirname "${BASH_SOURCE[0]}")/.." && pwd)"
 home="${DALVORIA_HOME:-$HOME/DalvoRiaInstall}"
 export MONO_REGISTRY_PATH="${MONO_REGISTRY_PATH:-$home/registry}"
-export PATH="$root/stubs/bin:$PATH" MONO_IOMAP=all LANG=en_GB.UTF-8 LC_ALL=en_GB.UTF-8
+export PATH="$root/stubs/bin:$PATH" MONO_IOMAP=all LANG=en_GB.UTF-8 LC_ALL=en_GB.UTF-8 FONTCONFIG_FILE="$root/run/fonts.conf"
 
 if ! locale -a 2>/dev/null | grep -qi '^en_GB.utf8$' && [ "$(id -u)" = 0 ]; then
   sed -i 's/^# *\(en_GB.UTF-8 UTF-8\)/\1/' /etc/locale.gen && locale-gen >/dev/null

@@ -11,7 +11,7 @@ runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tool
 run="$(mktemp -d /tmp/suite-tests.XXXXXX)"
 mkdir -p "$run/registry" "$run/home" "$run/tmp"
 export MONO_REGISTRY_PATH="$run/registry" STUB_LOG="$run/stubs-bin.log" TEST_RUN_DIR="$run"
-export PATH="$root/stubs/bin:$PATH" MONO_IOMAP=all LANG=en_GB.UTF-8 LC_ALL=en_GB.UTF-8
+export PATH="$root/stubs/bin:$PATH" MONO_IOMAP=all LANG=en_GB.UTF-8 LC_ALL=en_GB.UTF-8 FONTCONFIG_FILE="$root/run/fonts.conf"
 
 services=()
 stop_services() {

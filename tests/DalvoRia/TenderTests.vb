@@ -196,6 +196,26 @@ Public Class TenderTests
         Assert.Equal(0, terminal_screen.checkout.Rows.Count)
     End Sub
 
+    ' The form is designed for the font "Microsoft Sans Serif" at 6x13 and held at its MaximumSize
+    ' (by the window manager; Xvfb alone does not hold it): with a larger font the controls grow and
+    ' the right-hand ones fall outside the client area it is held to (issue 19).
+    <Fact>
+    Public Sub Change_box_and_keypad_OK_and_CLR_lie_inside_the_payment_screen()
+        sell("1010")
+        Dim outside As New List(Of String)
+        Assert.True(EndsAndFreesOwner(Of MultiTender)(till, Sub() GetType(terminal_screen).GetMethod("btn_complete_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(till, {till.btn_complete, EventArgs.Empty}),
+                                                      Sub(f)
+                                                          mt = f
+                                                          Dim held As New Drawing.Rectangle(Drawing.Point.Empty, mt.MaximumSize - (mt.Size - mt.ClientSize))
+                                                          For Each c As Control In {mt.txt_change, mt.btn_ok, mt.btn_clr}
+                                                              Dim r = mt.RectangleToClient(c.Parent.RectangleToScreen(c.Bounds))
+                                                              If Not held.Contains(r) Then outside.Add(c.Name & " at " & r.ToString & " outside " & held.ToString)
+                                                          Next
+                                                          mt.btn_reject.PerformClick()
+                                                      End Sub))
+        Assert.Empty(outside)
+    End Sub
+
     ' Complete Transaction on the till opens the payment screen as a dialog; once a sale is
     ' completed the till takes input for the next one.
     <Fact>
