@@ -90,6 +90,11 @@ Public Class TenderTests
         Next
     End Sub
 
+    ' Complete Transaction on the till, which opens the payment screen with ShowDialog.
+    Private Sub complete_transaction()
+        GetType(terminal_screen).GetMethod("btn_complete_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(till, {till.btn_complete, EventArgs.Empty})
+    End Sub
+
     ' Complete Sale, as the till opens the payment screen (its default instance).
     Private Sub pay()
         till.Timer1.Enabled = False
@@ -203,7 +208,7 @@ Public Class TenderTests
     Public Sub Change_box_and_keypad_OK_and_CLR_lie_inside_the_payment_screen()
         sell("1010")
         Dim outside As New List(Of String)
-        Assert.True(EndsAndFreesOwner(Of MultiTender)(till, Sub() GetType(terminal_screen).GetMethod("btn_complete_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(till, {till.btn_complete, EventArgs.Empty}),
+        Assert.True(EndsAndFreesOwner(Of MultiTender)(till, AddressOf complete_transaction,
                                                       Sub(f)
                                                           mt = f
                                                           Dim held As New Drawing.Rectangle(Drawing.Point.Empty, mt.MaximumSize - (mt.Size - mt.ClientSize))
@@ -222,7 +227,7 @@ Public Class TenderTests
     Public Sub Two_sales_in_a_row_from_the_till()
         For Each barcode In {"1010", "1040"}
             sell(barcode)
-            Assert.True(EndsAndFreesOwner(Of MultiTender)(till, Sub() GetType(terminal_screen).GetMethod("btn_complete_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(till, {till.btn_complete, EventArgs.Empty}),
+            Assert.True(EndsAndFreesOwner(Of MultiTender)(till, AddressOf complete_transaction,
                                                           Sub(f)
                                                               mt = f
                                                               tap(mt.btn_cash)
