@@ -41,6 +41,8 @@ for f in sys.argv[1:]:
         asm += ET.parse(f).getroot().findall("assembly")
     except Exception:
         pass
+for t in (t for a in asm for t in a.iter("test") if t.get("result") == "Fail"):   # again at the end, where a log's tail shows it
+    print(f"[FAIL] {t.get('name')}: {t.findtext('failure/message', '').strip()}\n{t.findtext('failure/stack-trace', '').strip()}")
 passed = sum(int(a.get("passed", 0)) for a in asm)
 failed = sum(int(a.get("failed", 0)) + int(a.get("errors", 0)) for a in asm)
 print(f"{passed} passed, {failed} failed")
