@@ -28,9 +28,17 @@ done
 # and default form instances, which one class's tests would otherwise leave to the next.
 rc=0
 classes=$(grep -rlE "<(Fact|Theory)" tests --include=*.vb | xargs grep -hoP '^\s*Public (NotInheritable )?Class \K\w+Tests\b' | sort -u)
+# A class whose runner ends without its results file runs once more: Mono can crash while it
+# unloads the tests' AppDomain after the last test, when a timer of the domain fires just then.
+# A class that timed out does not.
 for c in $classes; do
-  HOME="$run/home" TMPDIR="$run/tmp" timeout "${TEST_TIMEOUT:-900}" xvfb-run -a -s "-screen 0 1280x1024x24" \
-    mono "$runner" tests/bin/Debug/net48/Tests.exe -noshadow -parallel none -verbose -class "Tests.$c" -xml "$run/results-$c.xml" || rc=1
+  for try in 1 2; do
+    c_rc=0
+    HOME="$run/home" TMPDIR="$run/tmp" timeout "${TEST_TIMEOUT:-900}" xvfb-run -a -s "-screen 0 1280x1024x24" \
+      mono "$runner" tests/bin/Debug/net48/Tests.exe -noshadow -parallel none -verbose -class "Tests.$c" -xml "$run/results-$c.xml" || c_rc=$?
+    if [ -f "$run/results-$c.xml" ] || [ $c_rc = 124 ]; then break; fi
+  done
+  [ $c_rc = 0 ] || rc=1
 done
 
 python3 - "$run"/results-*.xml <<'PY' || rc=1
