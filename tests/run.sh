@@ -30,11 +30,12 @@ rc=0
 classes=$(grep -rlE "<(Fact|Theory)" tests --include=*.vb | xargs grep -hoP '^\s*Public (NotInheritable )?Class \K\w+Tests\b' | sort -u)
 # A class whose runner ends without its results file runs once more: Mono can crash while it
 # unloads the tests' AppDomain after the last test, when a timer of the domain fires just then.
-# A class that timed out does not.
+# A class that timed out does not. Xvfb runs with -noreset: by default it resets when its last
+# client leaves and refuses a client that connects meanwhile, such as a program a test's child starts.
 for c in $classes; do
   for try in 1 2; do
     c_rc=0
-    HOME="$run/home" TMPDIR="$run/tmp" timeout "${TEST_TIMEOUT:-900}" xvfb-run -a -s "-screen 0 1280x1024x24" \
+    HOME="$run/home" TMPDIR="$run/tmp" timeout "${TEST_TIMEOUT:-900}" xvfb-run -a -s "-screen 0 1280x1024x24 -noreset" \
       mono "$runner" tests/bin/Debug/net48/Tests.exe -noshadow -parallel none -verbose -class "Tests.$c" -xml "$run/results-$c.xml" || c_rc=$?
     if [ -f "$run/results-$c.xml" ] || [ $c_rc = 124 ]; then break; fi
   done
