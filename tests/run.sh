@@ -26,22 +26,23 @@ done
 
 # Each test class runs in a process of its own: the programs keep their state in Shared fields
 # and default form instances, which one class's tests would otherwise leave to the next.
-rc=0
+rc=0 ended=
 classes=$(grep -rlE "<(Fact|Theory)" tests --include=*.vb | xargs grep -hoP '^\s*Public (NotInheritable )?Class \K\w+Tests\b' | sort -u)
 # A class whose runner ends without its results file runs once more: Mono can crash while it
-# unloads the tests' AppDomain after the last test, when a timer of the domain fires just then.
-# A class that timed out does not. Xvfb runs with -noreset: by default it resets when its last
-# client leaves and refuses a client that connects meanwhile, such as a program a test's child starts.
+# unloads the tests' AppDomain after the last test, and a runner has hung until the timeout.
+# Xvfb runs with -noreset: by default it resets when its last client leaves and refuses a client
+# that connects meanwhile, such as a program a test's child starts.
 for c in $classes; do
   for try in 1 2; do
     c_rc=0
     HOME="$run/home" TMPDIR="$run/tmp" timeout "${TEST_TIMEOUT:-900}" xvfb-run -a -s "-screen 0 1280x1024x24 -noreset" \
       mono "$runner" tests/bin/Debug/net48/Tests.exe -noshadow -parallel none -verbose -class "Tests.$c" -xml "$run/results-$c.xml" || c_rc=$?
-    if [ -f "$run/results-$c.xml" ] || [ $c_rc = 124 ]; then break; fi
+    if [ -f "$run/results-$c.xml" ]; then break; fi
   done
-  [ $c_rc = 0 ] || rc=1
+  [ $c_rc = 0 ] || { rc=1; ended+="$c (exit code $c_rc, try $try) "; }
 done
 
+[ -z "$ended" ] || echo "Runners that failed: $ended"   # 124: timed out
 python3 - "$run"/results-*.xml <<'PY' || rc=1
 import sys, xml.etree.ElementTree as ET
 asm = []
