@@ -47,6 +47,7 @@ Public Class A4Receipt
             goods_total = 0
             vat_total = 0
             item_number = 0
+            sales_completed = False
             vat_table.Clear()
 
             CreateItemTable()
@@ -79,6 +80,7 @@ Public Class A4Receipt
             loc_x.X = PageBoundRight - (logo.Width / logo.HorizontalResolution * 100) - right_margin
             loc_x.Y = top_margin
             e.Graphics.DrawImage(logo, loc_x)
+            logo.Dispose()
         Catch
             MsgBox("An error occured whilst trying to access your business logo image file. Please ensure that this is set correctly in the system admin section.", MsgBoxStyle.Exclamation)
             Exit Sub
@@ -157,6 +159,7 @@ Public Class A4Receipt
         brush = New SolidBrush(Color.LightBlue)
         ' Shaded cell behind the final TOTAL figure.
         e.Graphics.FillRectangle(brush, PageBoundRight - 210 - right_margin, PageBoundBottom - bottom_margin - 25, 210, 25)
+        brush.Dispose()
 
         e.Graphics.DrawRectangle(Pens.Blue, left_margin, grid_top, printable_width, printable_height - 330)
 
@@ -667,8 +670,8 @@ Public Class A4Receipt
     End Sub
 
     Private Sub print_card_receipt()
-        Dim Customer_receipt As StreamReader
-        Dim Merchant_receipt As StreamReader
+        Dim Customer_receipt As StreamReader = Nothing
+        Dim Merchant_receipt As StreamReader = Nothing
 
         Try
 
@@ -727,6 +730,9 @@ Public Class A4Receipt
 
         Catch ex As Exception
             MsgBox("An error occurred during printing of the credit card receipt!" & vbCr & vbCr & ex.Message, MsgBoxStyle.Exclamation)
+        Finally
+            If Customer_receipt IsNot Nothing Then Customer_receipt.Close()
+            If Merchant_receipt IsNot Nothing Then Merchant_receipt.Close()
         End Try
     End Sub
 
