@@ -244,7 +244,7 @@ Public Class CashUp
         End If
 
         ' then where it is populated with data for this station
-        sql = "SELECT * FROM transactions WHERE transaction_station = " & StationID & " AND transaction_id > " & LastZTransID & " ORDER BY transaction_id"
+        sql = "SELECT * FROM transactions WHERE transaction_station = " & StationID & " AND transaction_id > " & LastZTransID & " AND transaction_id <= " & EndTxnID & " ORDER BY transaction_id"
         da_transactions = New OleDbDataAdapter(sql, con)
         ' Fill appends to an existing table. Clearing first leaves only this station's rows for
         ' the totals and the empty check in CashUp_Shown.
@@ -256,7 +256,7 @@ Public Class CashUp
         'Get a list of all movements since the last reset (a reset will always occur on a z report or z reset command to pre-empt this lookup)
         Dim LastFloatDate As Date = Now()
         If Not IsDBNull(ds.Tables("settings").Rows(0)("z_last_reset_time")) Then LastFloatDate = ds.Tables("settings").Rows(0)("z_last_reset_time")
-        sql = ("SELECT * FROM terminal_float WHERE movement_time BETWEEN #" & LastFloatDate.ToString("yyyy/MM/dd HH:mm:ss") & "# AND #" & Now.ToString("yyyy/MM/dd HH:mm:ss") & "# ORDER BY movement_id")
+        sql = ("SELECT * FROM terminal_float WHERE movement_time BETWEEN #" & LastFloatDate.ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "# AND #" & Now.ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "# ORDER BY movement_id")
         da_float = New OleDbDataAdapter(sql, con_settings)
         da_float.Fill(ds, "cash_movements")
 
@@ -297,6 +297,7 @@ Public Class CashUp
                    "Subsequent transactions processed through this terminal will be included in the next Z period.", MsgBoxStyle.Information)
 
             Me.Close()
+            Exit Sub
         End If
 
         'Set report overview
@@ -334,9 +335,9 @@ Public Class CashUp
         txt_actual_cheques.ReadOnly = True
         txt_actual_cards.ReadOnly = True
 
-        txt_actual_cash.Text = String.Format("{0:f}", Val(txt_actual_cash.Text))
-        txt_actual_cheques.Text = String.Format("{0:f}", Val(txt_actual_cheques.Text))
-        txt_actual_cards.Text = String.Format("{0:f}", Val(txt_actual_cards.Text))
+        txt_actual_cash.Text = String.Format("{0:f}", CDec(txt_actual_cash.Text))
+        txt_actual_cheques.Text = String.Format("{0:f}", CDec(txt_actual_cheques.Text))
+        txt_actual_cards.Text = String.Format("{0:f}", CDec(txt_actual_cards.Text))
 
         'Calculate cash difference - remember to incorporate the float value.
         'In the case of z-resets in the same operating period the final float value will be variable 
@@ -603,8 +604,9 @@ Public Class CashUp
         ReceiptFile.Close()
 
 
+        Dim ReceiptStream As IO.StreamReader = Nothing
         Try
-            Dim ReceiptStream As New IO.StreamReader(terminal_screen.path & "\Working\cashup_receipt.txt")
+            ReceiptStream = New IO.StreamReader(terminal_screen.path & "\Working\cashup_receipt.txt")
 
             If Not ds.Tables("settings").Rows(0)("opos_printer_enable") Then
                 terminal_screen.printer_port.Write(ReceiptStream.ReadToEnd())
@@ -636,6 +638,7 @@ Public Class CashUp
             txt_actual_cards.Enabled = False
 
         Catch ex As Exception
+            If ReceiptStream IsNot Nothing Then ReceiptStream.Close()
             btn_print.Text = "Print Z Receipt"
             MsgBox("A printing error occured!" & vbCr & vbCr & ex.Message, MsgBoxStyle.Exclamation)
         End Try

@@ -560,12 +560,13 @@ Public Class TenderTests
         pump(Function() z.btn_submit.Enabled)
         z.txt_actual_cash.Text = "39"
         z.txt_actual_cheques.Text = "20"
-        z.txt_actual_cards.Text = "30"
+        z.txt_actual_cards.Text = "1,030"   ' a thousands separator
         z.btn_submit.PerformClick()
         Assert.Equal("40.00", z.txt_expected_cash.Text)
         Assert.Equal("1.00 DOWN", z.txt_error_cash.Text)
         Assert.Equal("0.00", z.txt_error_cheques.Text)
-        Assert.Equal("0.00", z.txt_error_cards.Text)
+        Assert.Equal("1030.00", z.txt_actual_cards.Text)
+        Assert.Equal("1000.00 UP", z.txt_error_cards.Text)
         Assert.Equal("90.00", z.txt_total_expected.Text)
         Assert.Equal("39.00", z.txt_required_removal.Text)   ' fixed float 0.00
         z.btn_print.PerformClick()   ' no port is open: the receipt file is written, the send fails
