@@ -206,6 +206,9 @@ Module GeneralFunctions
                     entryName = InputFile.Remove(0, InputFile.LastIndexOf("/") + 1)
                 Else
                     MsgBox("Error in input ZIP filename! - Process must exit.", MsgBoxStyle.Exclamation)
+                    fs.Close()
+                    zipStream.Finish()
+                    zipStream.Close()
                     Exit Sub 'nothing can be done with this - should never happen
                 End If
 
