@@ -30,6 +30,7 @@ Partial Public Class MultiTender
 
             'Now we need to check how much the total is.  The main tender value needs to be negative for negative transactions.
 
+            If Not IsNumeric(txt_value.Text) Then Exit Sub
             'Check to make sure the main tender value is negative if the transactio is negative!
             If txt_total.Text < 0 Then
                 ' Refund totals are negative, so a positive entry is flipped to match. A negative
@@ -313,7 +314,7 @@ Partial Public Class MultiTender
                             item.SubItems.Add(String.Format("{0:c}", CDec(ds.Tables("settings").Rows(0).Item("surcharge_cards") - 100) / 100))
                         Else
                             item.SubItems.Add(String.Format("{0:c}", _
-                            CDec(txt_value.Text) * ds.Tables("settings").Rows(0).Item("surcharge_cards") / 100))
+                            (CDec(txt_value.Text) + CashBackValue) * ds.Tables("settings").Rows(0).Item("surcharge_cards") / 100))
                         End If
                     Else
                         item.SubItems.Add(String.Format("{0:c}", 0))
@@ -335,7 +336,7 @@ Partial Public Class MultiTender
                         If ds.Tables("settings").Rows(0).Item("surcharge_debitcards") >= 100 Then
                             item.SubItems.Add(String.Format("{0:c}", CDec(ds.Tables("settings").Rows(0).Item("surcharge_debitcards") - 100) / 100))
                         Else
-                            item.SubItems.Add(String.Format("{0:c}", CDec(txt_value.Text) * ds.Tables("settings").Rows(0).Item("surcharge_debitcards") / 100))
+                            item.SubItems.Add(String.Format("{0:c}", (CDec(txt_value.Text) + CashBackValue) * ds.Tables("settings").Rows(0).Item("surcharge_debitcards") / 100))
                         End If
                     Else
                         item.SubItems.Add(String.Format("{0:c}", 0))

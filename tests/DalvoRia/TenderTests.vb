@@ -279,6 +279,19 @@ Public Class TenderTests
     End Sub
 
     <Fact>
+    Public Sub Card_surcharge_counts_the_cashback()
+        exec("settings.mdb", "UPDATE eft_settings SET cashback_enable = True")
+        exec("settings.mdb", "UPDATE settings SET surcharge_cards = 2")
+        sell("1010")
+        pay()
+        tap(mt.btn_credit_card)
+        keys(mt, "10.00")
+        mt.txt_cashback.Text = "10.00"
+        tap(mt.btn_ok)
+        Assert.Equal(String.Format("{0:c}", 0.4), mt.lv_payments.Items(0).SubItems(2).Text)   ' 2% of £10 plus £10 cashback
+    End Sub
+
+    <Fact>
     Public Sub Insufficient_funds_refused()
         sell("1010")
         pay()
