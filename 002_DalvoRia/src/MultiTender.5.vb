@@ -220,9 +220,9 @@ Partial Public Class MultiTender
             If training_mode = True Then
                 My.Settings.last_transaction_id = -66
             End If
-
-            My.Settings.Save()
         End If
+
+        My.Settings.Save()
         TransactionWorker.ReportProgress(0, "BUTTON_COMPLETE")
         TransactionFinalised = False
         My.Settings.last_transaction_eft = False
