@@ -225,11 +225,13 @@ Partial Public Class MultiTender
       ' Jet binds ? parameters by position, not name, so the order of Parameters.Add must match.
       sql = "UPDATE settings SET float_value = ? WHERE settings_id = 1"
 
-      con.Open()
-      Dim cmd As New OleDbCommand(sql, con)
-      cmd.Parameters.Add("@float_value", OleDbType.Currency).Value = new_cash
-      cmd.ExecuteNonQuery()
-      con.Close()
+      Using con
+        con.Open()
+        Dim cmd As New OleDbCommand(sql, con)
+        cmd.Parameters.Add("@float_value", OleDbType.Currency).Value = new_cash
+        cmd.ExecuteNonQuery()
+        con.Close()
+      End Using
 
       terminal_screen.WriteSysLog("<PS> Begin UpdateFloat (" & Value & " >> " & new_cash & ")")
     Catch ex As Exception
