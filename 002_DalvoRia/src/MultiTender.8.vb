@@ -121,8 +121,10 @@ Partial Public Class MultiTender
         x = 0
         ' x runs from 0 to 10, so the update gets at most eleven attempts. After the last conflict
         ' the loop ends and the method goes on to the post-sync.
+        Dim saved_codes As New List(Of String)
         While x <= 10
 
+            Dim pending_codes As New List(Of String)
             Try
                 ' The command builder derives the UPDATE and DELETE commands from da_stock's
                 ' SELECT. It is rebuilt on each pass because da_stock is replaced after a
@@ -131,8 +133,12 @@ Partial Public Class MultiTender
 
                 For i = 0 To terminal_screen.checkout.Rows.Count - 1
 
+                    If saved_codes.Contains(terminal_screen.checkout.Rows(i).Item("code").ToString()) Then GoTo track_level_next
+
                     'Retrieve corresponding stock item from stock table
                     selected_stock = ds.Tables("stock").Select("item_id ='" & Replace(terminal_screen.checkout.Rows(i).Item("code").ToString(), "'", "''") & "'")
+
+                    If selected_stock.Length = 0 Then GoTo track_level_next
 
                     'If track level not enabled, then continue
                     If selected_stock(0).Item("track_level") = False Then
@@ -177,14 +183,23 @@ Partial Public Class MultiTender
 track_level_next:
                 Next
 
+                For Each stock_row As DataRow In ds.Tables("stock").Rows
+                    If stock_row.RowState = DataRowState.Modified Then pending_codes.Add(stock_row.Item("item_id").ToString())
+                    If stock_row.RowState = DataRowState.Deleted Then pending_codes.Add(stock_row.Item("item_id", DataRowVersion.Original).ToString())
+                Next
+
                 da_stock.Update(ds, "stock")
 
                 Exit While
 
             Catch dbc_ex As DBConcurrencyException
                 ' On a concurrency conflict the stock rows are refilled from the database. This
-                ' discards the in-memory deductions, and the next pass reapplies every checkout
-                ' line to the fresh levels.
+                ' discards the in-memory deductions, and the next pass reapplies the checkout
+                ' lines whose items were not yet written to the fresh levels.
+                For Each pending_code As String In pending_codes
+                    Dim still_pending As DataRow() = ds.Tables("stock").Select("item_id ='" & Replace(pending_code, "'", "''") & "'", "", DataViewRowState.ModifiedCurrent Or DataViewRowState.Deleted)
+                    If still_pending.Length = 0 AndAlso Not saved_codes.Contains(pending_code) Then saved_codes.Add(pending_code)
+                Next
                 da_stock = New OleDb.OleDbDataAdapter(sql, con)
                 For Each code As String In stock_codes
                     da_stock.SelectCommand.Parameters.AddWithValue("?", code)
