@@ -20,6 +20,7 @@ Partial Public Class MultiTender
         End If
         ' The StreamWriter replaces any receipt.txt left by the previous sale.
         Dim str_receipt As New StreamWriter(terminal_screen.path & "\Working\receipt.txt")
+        Try
         str_receipt.WriteLine(ds.Tables("settings").Rows(0).Item("business_name"))
         str_receipt.WriteLine(ds.Tables("settings").Rows(0).Item("business_address"))
         str_receipt.WriteLine(ds.Tables("settings").Rows(0).Item("business_tel"))
@@ -258,6 +259,8 @@ Partial Public Class MultiTender
                         str_receipt.WriteLine("{0," & lim & "}{1,8}", "On Account:", CType(item.SubItems(3).Text, Decimal))
                     Case "Part-Ex"
                         str_receipt.WriteLine("{0," & lim & "}{1,8}", "Part-Ex:", CType(item.SubItems(3).Text, Decimal))
+                    Case ds.Tables("settings").Rows(0).Item("custom_pay_name_1")
+                        str_receipt.WriteLine("{0," & lim & "}{1,8}", ds.Tables("settings").Rows(0).Item("custom_pay_name_1") & ":", CType(item.SubItems(3).Text, Decimal))
                 End Select
             Next
             str_receipt.WriteLine()
@@ -273,7 +276,9 @@ Partial Public Class MultiTender
         End If
         str_receipt.WriteLine()
         str_receipt.WriteLine(ds.Tables("settings").Rows(0).Item("receipt_footer"))
-        str_receipt.Close()
+        Finally
+            str_receipt.Close()
+        End Try
     End Sub
 
     Private Sub btn_confirm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_confirm.Click
