@@ -104,18 +104,18 @@ Partial Public Class MultiTender
     ''' user32 call that brings the given window to the foreground so it takes keyboard input.
     ''' </summary>
     Private Declare Function SetForegroundWindow Lib "user32" _
-        (ByVal hWnd As Long) As Long
+        (ByVal hWnd As IntPtr) As Integer
 
     ''' <summary>
     ''' user32 call that restores a minimised window to its previous size and position.
     ''' </summary>
     Private Declare Function OpenIcon Lib "user32" _
-        (ByVal hWnd As Long) As Long
+        (ByVal hWnd As IntPtr) As Integer
 
     ''' <summary>
     ''' user32 call that synthesises mouse motion and button clicks; dwFlags selects which.
     ''' </summary>
-    Declare Sub mouse_event Lib "user32" (ByVal dwFlags As Long, ByVal dx As Long, ByVal dy As Long, ByVal cButtons As Long, ByVal dwExtraInfo As Long)
+    Declare Sub mouse_event Lib "user32" (ByVal dwFlags As Integer, ByVal dx As Integer, ByVal dy As Integer, ByVal cButtons As Integer, ByVal dwExtraInfo As Integer)
 
     ''' <summary>
     ''' InitializeComponent creates every control declared above; until it returns those fields are
