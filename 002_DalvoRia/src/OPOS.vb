@@ -29,12 +29,11 @@ Module OPOS
             ' The splash label names the device before any driver call, so a pause or error
             ' message can be tied to that device.
             SplashScreen1.lab_action.Text = "Starting OPOS Printer..."
-            Dim bill_device_type As String = "PosPrinter"
             Try
                 ' A setting of "-1" takes the explorer's default device of this type instead of
                 ' searching for a saved id.
                 If terminal_screen.ds.Tables("settings").Rows(0)("opos_printer_id") = "-1" Then
-                    Dim printer_device As Microsoft.PointOfService.DeviceInfo = pos_explorer.GetDevice("PosPrinter", bill_device_type) 'name isn't used but has to be set to something
+                    Dim printer_device As Microsoft.PointOfService.DeviceInfo = pos_explorer.GetDevice("PosPrinter") 'default device of this type
                     opos_printer = pos_explorer.CreateInstance(printer_device)
                 Else
                     For Each DeviceInfo As Microsoft.PointOfService.DeviceInfo In pos_explorer.GetDevices()
@@ -49,6 +48,7 @@ Module OPOS
                             End If
                         End If
                     Next
+                    If opos_printer Is Nothing Then Throw New Exception("No attached OPOS printer matches the saved device id.")
                 End If
             Catch ex As Exception
                 MsgBox("An error occured during the startup of your OPOS printer!" + vbNewLine + vbNewLine + "Please ensure your OPOS driver is confirgured correctly. For more help check our website help section. If you need to contact our support team regarding this error please provide the following error text:-" + vbNewLine + vbNewLine + ex.Message, MsgBoxStyle.Exclamation)
@@ -72,10 +72,9 @@ Module OPOS
             ' every failure above leaves the sub early.
             If terminal_screen.ds.Tables("settings").Rows(0)("cash_drawer_enable") = True Then
                 SplashScreen1.lab_action.Text = "Starting OPOS Cash Drawer..."
-                Dim drawer_device_type As String = "CashDrawer"
                 Try
                     If terminal_screen.ds.Tables("settings").Rows(0)("opos_drawer_id") = "-1" Then
-                        Dim printer_device As Microsoft.PointOfService.DeviceInfo = pos_explorer.GetDevice("CashDrawer", drawer_device_type) 'name isn't used but has to be set to something
+                        Dim printer_device As Microsoft.PointOfService.DeviceInfo = pos_explorer.GetDevice("CashDrawer") 'default device of this type
                         opos_drawer = pos_explorer.CreateInstance(printer_device)
                     Else
                         For Each DeviceInfo As Microsoft.PointOfService.DeviceInfo In pos_explorer.GetDevices()
@@ -86,6 +85,7 @@ Module OPOS
                                 End If
                             End If
                         Next
+                        If opos_drawer Is Nothing Then Throw New Exception("No attached OPOS cash drawer matches the saved device id.")
                     End If
                 Catch ex As Exception
                     MsgBox("An error occured during the startup of your OPOS cash drawer!" + vbNewLine + vbNewLine + "Please ensure your OPOS driver is confirgured correctly. For more help check our website help section. If you need to contact our support team regarding this error please provide the following error text:-" + vbNewLine + vbNewLine + ex.Message, MsgBoxStyle.Exclamation)
@@ -107,10 +107,9 @@ Module OPOS
     Private Sub start_display()
         If terminal_screen.ds.Tables("settings").Rows(0)("display_enable") = True And terminal_screen.ds.Tables("settings").Rows(0)("opos_display_enable") = True Then
             SplashScreen1.lab_action.Text = "Starting OPOS Customer Display..."
-            Dim bill_device_type As String = "LineDisplay"
             Try
                 If terminal_screen.ds.Tables("settings").Rows(0)("opos_display_id") = "-1" Then
-                    Dim printer_device As Microsoft.PointOfService.DeviceInfo = pos_explorer.GetDevice("LineDisplay", bill_device_type) 'name isn't used but has to be set to something
+                    Dim printer_device As Microsoft.PointOfService.DeviceInfo = pos_explorer.GetDevice("LineDisplay") 'default device of this type
                     opos_display = pos_explorer.CreateInstance(printer_device)
                 Else
                     For Each DeviceInfo As Microsoft.PointOfService.DeviceInfo In pos_explorer.GetDevices()
@@ -121,6 +120,7 @@ Module OPOS
                             End If
                         End If
                     Next
+                    If opos_display Is Nothing Then Throw New Exception("No attached OPOS customer display matches the saved device id.")
                 End If
             Catch ex As Exception
                 MsgBox("An error occured during the startup of your OPOS customer display!" + vbNewLine + vbNewLine + "Please ensure your OPOS driver is confirgured correctly. For more help check our website help section. If you need to contact our support team regarding this error please provide the following error text:-" + vbNewLine + vbNewLine + ex.Message, MsgBoxStyle.Exclamation)
@@ -143,10 +143,9 @@ Module OPOS
         ' under cash_drawer_enable.
         If terminal_screen.ds.Tables("settings").Rows(0)("opos_drawer_enable") = True Then
             SplashScreen1.lab_action.Text = "Starting OPOS Cash Drawer..."
-            Dim device_type As String = "CashDrawer"
             Try
                 If terminal_screen.ds.Tables("settings").Rows(0)("opos_drawer_id") = "-1" Then
-                    Dim drawer_device As Microsoft.PointOfService.DeviceInfo = pos_explorer.GetDevice("CashDrawer", device_type) 'name isn't used but has to be set to something
+                    Dim drawer_device As Microsoft.PointOfService.DeviceInfo = pos_explorer.GetDevice("CashDrawer") 'default device of this type
                     opos_drawer = pos_explorer.CreateInstance(drawer_device)
                 Else
                     For Each DeviceInfo As Microsoft.PointOfService.DeviceInfo In pos_explorer.GetDevices()
@@ -157,6 +156,7 @@ Module OPOS
                             End If
                         End If
                     Next
+                    If opos_drawer Is Nothing Then Throw New Exception("No attached OPOS cash drawer matches the saved device id.")
                 End If
             Catch ex As Exception
                 MsgBox("An error occured during the startup of your OPOS cash drawer!" + vbNewLine + vbNewLine + "Please ensure your OPOS driver is confirgured correctly. For more help check our website help section. If you need to contact our support team regarding this error please provide the following error text:-" + vbNewLine + vbNewLine + ex.Message, MsgBoxStyle.Exclamation)

@@ -60,8 +60,8 @@ Namespace Global.Microsoft.PointOfService
                 New DeviceInfo("LineDisplay", "Line Display", "display.txt")})
         End Function
 
-        ' The default device of that type: the stand-in has one of each, whatever the logical name.
-        Public Function GetDevice(ByVal type As String, ByVal logicalName As String) As DeviceInfo
+        ' The default device of that type: the stand-in has one of each.
+        Public Function GetDevice(ByVal type As String) As DeviceInfo
             For Each d As DeviceInfo In GetDevices()
                 If d.Type = type Then Return d
             Next
