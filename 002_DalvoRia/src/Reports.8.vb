@@ -16,8 +16,8 @@ Partial Public Class reports
                 ListView1.Columns.Add("Units Sold", 100, HorizontalAlignment.Right)
                 ListView1.Columns.Add("Revenue", 100, HorizontalAlignment.Right)
                 ' The dates go into a Jet date literal between # marks, in year, month, day order.
-                Dim datestartsel As String = dept_from.Value.ToString("yyyy/MM/dd HH:mm:ss")
-                Dim dateendsel As String = dept_to.Value.ToString("yyyy/MM/dd HH:mm:ss")
+                Dim datestartsel As String = dept_from.Value.ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture)
+                Dim dateendsel As String = dept_to.Value.ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture)
                 sql = "SELECT * FROM transactions WHERE transaction_time BETWEEN #" & datestartsel & "# AND #" & dateendsel & "#"
                 da_transactions = New System.Data.OleDb.OleDbDataAdapter(sql, con)
                 ' Fill adds to rows already in the table, so the previous run's rows are cleared
@@ -29,6 +29,9 @@ Partial Public Class reports
                 Dim transactions As DataRow() = ds.Tables("transactions").Select()
                 If transactions.Length = 0 Then
                     MsgBox("No transactions found for the selected time period!", MsgBoxStyle.Information)
+                    btn_preview.Enabled = False
+                    btn_print.Enabled = False
+                    btn_export.Enabled = False
                     Exit Sub
                 End If
                 ' DoEvents lets this placeholder paint before BeginUpdate stops redrawing. The
