@@ -264,6 +264,7 @@ Partial Public Class terminal_screen
                         Else
                             txt_input.Clear()
                         End If
+                        new_stock_item_dialog.Dispose()
                     Else
                         'in this section there is a user logged in, so if admin... allow adding of stock item
                         If logged_in > -1 Then
@@ -279,9 +280,11 @@ Partial Public Class terminal_screen
                                 Else
                                     txt_input.Clear()
                                 End If
+                                new_stock_item_dialog.Dispose()
                             Else
                                 Dim new_stock_item_dialog As New stock_not_found_dialog
                                 new_stock_item_dialog.ShowDialog()
+                                new_stock_item_dialog.Dispose()
                                 txt_input.Clear()
                             End If
                         Else
@@ -290,6 +293,7 @@ Partial Public Class terminal_screen
                 Else
                     Dim new_stock_item_dialog As New stock_not_found_dialog
                     new_stock_item_dialog.ShowDialog()
+                    new_stock_item_dialog.Dispose()
                     txt_input.Clear()
                 End If
             End If
