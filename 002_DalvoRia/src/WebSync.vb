@@ -194,7 +194,6 @@ Public Class WebSync
                         sql2 = sql2 & " ELSE " & LevelField2 & " END"
 
                         If type = "EE_MASTER_UPRICE" Then
-                            level = False
                             price_sql = "UPDATE " & TableName & " SET " & PriceField & " = CASE"
                             price_sql2 = "UPDATE " & TableName2 & " SET " & PriceField2 & " = CASE"
 
@@ -430,6 +429,7 @@ Public Class WebSync
             Client.Connect(terminal_screen.ds.Tables("settings").Rows(0).Item("server_ip"), 7878)
         Catch ex As Exception
             ErrorText = "Failed to connect to the EEOnline server. Please ensure the EEOnline server terminal is up and running."
+            Client.Close()
             Return False
         End Try
 
@@ -454,9 +454,11 @@ Public Class WebSync
 
                     If feedback.Contains("SYNC_OK") Then
                         SyncTime = feedback.Substring(8, 8)
+                        Client.Close()
                         Return True
                     Else
                         ErrorText = feedback
+                        Client.Close()
                         Return False
                     End If
                 Else
@@ -467,6 +469,7 @@ Public Class WebSync
         End While
 
         If x >= 20 Then ErrorText = "The EEOnline server did not respond in the required time. Please ensure the EEOnline server terminal is up and running."
+        Client.Close()
     End Function
 
     'Compare web server and local server stock levels, and work out easiest way to sync
@@ -723,6 +726,7 @@ Public Class WebSync
                 SSHSession2.setPortForwardingL(17002, "localhost", 3306)
             Catch ex As Exception
                 ErrorText = "Error while connecting via SSH to web server 2!" & vbNewLine & vbNewLine & ex.Message
+                CloseTunnels()
                 Return False
             End Try
         End If
