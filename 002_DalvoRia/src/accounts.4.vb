@@ -45,6 +45,7 @@ Partial Public Class accounts
             top_right.X = CInt(PageBoundRight - invoice_logo.Width / invoice_logo.HorizontalResolution * 100 - right_margin)
             top_right.Y = top_margin
             e.Graphics.DrawImage(invoice_logo, top_right)
+            invoice_logo.Dispose()
         Catch
             MsgBox("An error occured whilst trying to access your business logo image file. Please ensure that this is set correctly in the system admin section.", MsgBoxStyle.Exclamation)
             Exit Sub
@@ -184,6 +185,7 @@ Partial Public Class accounts
                             End If
                             line_number += 1
                             item_number += 1
+                            sub_header_font.Dispose()
                             sub_header_font = New Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Point)
                             e.Graphics.DrawString(CStr(item_number), sub_header_font, Brushes.Black, left_margin + 5, item_header_top + 20 + 20 * line_number)
                             e.Graphics.DrawString(.Item("description"), sub_header_font, Brushes.Black, left_margin + 55, item_header_top + 20 + 20 * line_number)
@@ -247,6 +249,7 @@ Partial Public Class accounts
                         End If
                         line_number += 1
                         item_number += 1
+                        sub_header_font.Dispose()
                         sub_header_font = New Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Point)
                         e.Graphics.DrawString(CStr(item_number), sub_header_font, Brushes.Black, left_margin + 5, item_header_top + 20 + 20 * line_number)
                         e.Graphics.DrawString(.Item("description"), sub_header_font, Brushes.Black, left_margin + 55, item_header_top + 20 + 20 * line_number)
