@@ -64,6 +64,7 @@ Partial Public Class accounts
                 logo_point.X = PageBoundRight - ((trans_logo.Width / trans_logo.HorizontalResolution) * 100) - (right_margin)
                 logo_point.Y = top_margin
                 e.Graphics.DrawImage(trans_logo, logo_point)
+                trans_logo.Dispose()
             Catch
                 MsgBox("An error occured whilst trying to access your business logo image file. Please ensure that this is set correctly in the system admin section.", MsgBoxStyle.Exclamation)
                 ' If the logo cannot be loaded, nothing is drawn on this page and HasMorePages
@@ -204,6 +205,9 @@ Partial Public Class accounts
             Catch
                 MsgBox("Transaction details are not available for this transaction.", MsgBoxStyle.Information)
                 Me.Close()
+                e.HasMorePages = False
+                e.Cancel = True
+                Exit Sub
             End Try
 
             'print current balance of account at bottom of page
@@ -300,7 +304,7 @@ Partial Public Class accounts
         Else
             ' The amount is normalised to two decimals, so 12.5 becomes 12.50 before it is
             ' confirmed and stored.
-            answer = String.Format("{0:f}", Val(answer))
+            answer = String.Format("{0:f}", CDec(answer))
         End If
         'get user to enter comment as to customer transaction
         comment_string = InputBox("Please enter a comment for this manual transaction", "Transaction comment", "")

@@ -8,8 +8,8 @@ Partial Public Class accounts
             MsgBox("Must enter an amount first!", 48)
             Exit Sub
         Else
-            ' Val reads the input and "{0:f}" keeps two decimals, e.g. "12.5" becomes "12.50".
-            answer = String.Format("{0:f}", Val(answer))
+            ' "{0:f}" keeps two decimals, e.g. "12.5" becomes "12.50".
+            answer = String.Format("{0:f}", CDec(answer))
         End If
         comment_string = InputBox("Please enter a comment for this manual transaction", "Transaction comment")
         If String.IsNullOrEmpty(comment_string) Then
