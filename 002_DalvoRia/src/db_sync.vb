@@ -383,7 +383,7 @@ Module db_sync
             con.Open()
             cmd = New OleDb.OleDbCommand(sql, con)
             cmd.ExecuteNonQuery()
-            sql = "UPDATE settings SET label_width = 90 WHERE settings_id=1"
+            sql = "UPDATE settings SET label_width = 90 WHERE settings_id=1 AND label_width IS NULL"
             cmd = New OleDb.OleDbCommand(sql, con)
             cmd.ExecuteNonQuery()
             con.Close()
@@ -394,7 +394,7 @@ Module db_sync
             con.Open()
             cmd = New OleDb.OleDbCommand(sql, con)
             cmd.ExecuteNonQuery()
-            sql = "UPDATE settings SET label_height = 50 WHERE settings_id=1"
+            sql = "UPDATE settings SET label_height = 50 WHERE settings_id=1 AND label_height IS NULL"
             cmd = New OleDb.OleDbCommand(sql, con)
             cmd.ExecuteNonQuery()
             con.Close()
@@ -846,6 +846,8 @@ Module db_sync
         cmd = New OleDb.OleDbCommand(sql, con)
         cmd.ExecuteNonQuery()
         con.Close()
+        ds.Tables("settings").Rows(0)("db_version") = update_version
+        ds.Tables("settings").Rows(0).AcceptChanges()
 
     End Sub
 
@@ -934,18 +936,18 @@ Module db_sync
             cmd.ExecuteNonQuery()
             con.Close()
             'Get UD values from settings table
-            Dim ud1 As String = ds.Tables("settings").Rows(0)("ud1_name")
-            Dim ud2 As String = ds.Tables("settings").Rows(0)("ud2_name")
-            Dim ud3 As String = ds.Tables("settings").Rows(0)("ud3_name")
-            Dim ud4 As String = ds.Tables("settings").Rows(0)("ud4_name")
-            Dim ud5 As String = ds.Tables("settings").Rows(0)("ud5_name")
-            Dim ud6 As String = ds.Tables("settings").Rows(0)("ud6_name")
-            Dim ud7 As String = ds.Tables("settings").Rows(0)("ud7_name")
-            Dim ud8 As String = ds.Tables("settings").Rows(0)("ud8_name")
-            Dim ud9 As String = ds.Tables("settings").Rows(0)("ud9_name")
-            Dim ud10 As String = ds.Tables("settings").Rows(0)("ud10_name")
-            Dim ud11 As String = ds.Tables("settings").Rows(0)("ud11_name")
-            Dim ud12 As String = ds.Tables("settings").Rows(0)("ud12_name")
+            Dim ud1 As String = ds.Tables("settings").Rows(0)("ud1_name").ToString()
+            Dim ud2 As String = ds.Tables("settings").Rows(0)("ud2_name").ToString()
+            Dim ud3 As String = ds.Tables("settings").Rows(0)("ud3_name").ToString()
+            Dim ud4 As String = ds.Tables("settings").Rows(0)("ud4_name").ToString()
+            Dim ud5 As String = ds.Tables("settings").Rows(0)("ud5_name").ToString()
+            Dim ud6 As String = ds.Tables("settings").Rows(0)("ud6_name").ToString()
+            Dim ud7 As String = ds.Tables("settings").Rows(0)("ud7_name").ToString()
+            Dim ud8 As String = ds.Tables("settings").Rows(0)("ud8_name").ToString()
+            Dim ud9 As String = ds.Tables("settings").Rows(0)("ud9_name").ToString()
+            Dim ud10 As String = ds.Tables("settings").Rows(0)("ud10_name").ToString()
+            Dim ud11 As String = ds.Tables("settings").Rows(0)("ud11_name").ToString()
+            Dim ud12 As String = ds.Tables("settings").Rows(0)("ud12_name").ToString()
 
             ' Set 1 carries the twelve old names into name_1 to name_12 and leaves name_13 to
             ' name_20 empty. Sets 2 to 5 get the placeholder names UD1 to UD20.
@@ -2152,6 +2154,10 @@ Module db_sync
         Catch ex As Exception
             inform()
             create_new_version_table()
+            If ds.Tables.Contains("version_info") = False OrElse ds.Tables("version_info").Rows.Count = 0 Then
+                exception_message = ex.Message 'store exception message cause of fault
+                db_connect_error()
+            End If
 
         End Try
 
