@@ -32,7 +32,7 @@ Public Class delivery
 #Region "Button Layout"
     ''' <summary>
     ''' selected_stock and the stock code, barcode and supplier code boxes are kept here. Update
-    ''' Stock Level still acts on the last item found.
+    ''' Stock Level needs a new search first.
     ''' </summary>
     Private Sub btn_barcode_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_barcode.Click
 
@@ -278,7 +278,7 @@ Public Class delivery
     Private Sub update_quantity()
 
         '-------------START QUANTITY UPDATE-------------
-        If selected_stock.Length = 1 Then
+        If IsNothing(selected_stock) = False AndAlso selected_stock.Length = 1 AndAlso String.IsNullOrEmpty(txt_current_quantity.Text) = False Then
 
             'CHECK THAT THE BARCODE CAN BE UNIQUELY ASSIGNED
             For Each row As DataRow In admin_screen.ds.Tables("stock").Rows
@@ -539,7 +539,7 @@ Public Class delivery
 
                 'REMOVE COMPLETED DELIVERY ENTRY FROM ENTRY FIELDS
                 txt_delivery_quantity.BackColor = Color.White
-                ' The clears must stay after EEOCustomQueries, which reads txt_code, txt_barcode
+                ' The clears must stay after EEOCustomQueries, which reads txt_barcode
                 ' and txt_delivery_quantity. txt_delivery_quantity is cleared only after the label
                 ' buffer below has read it.
                 txt_code.Clear()
@@ -698,7 +698,7 @@ Public Class delivery
                 EEO_CUSTOM_1_QUERY = terminal_screen.ExtendedConfig.SelectSingleNode("ExtendedConfig")("EEO_CUSTOM_1_QUERY").InnerText
 
                 'REPLACE CUSTOM KEYS WITH ACTIVE DATA
-                EEO_CUSTOM_1_QUERY = EEO_CUSTOM_1_QUERY.Replace("[product_id]", txt_code.Text.Replace("'", "''"))
+                EEO_CUSTOM_1_QUERY = EEO_CUSTOM_1_QUERY.Replace("[product_id]", selected_stock(0)("item_id").ToString.Replace("'", "''"))
 
                 'READ CONDITION
                 If IsNothing(terminal_screen.ExtendedConfig.SelectSingleNode("ExtendedConfig")("EEO_CUSTOM_1_CONDITION")) = False Then
@@ -748,7 +748,7 @@ Public Class delivery
                 EEO_CUSTOM_2_QUERY = terminal_screen.ExtendedConfig.SelectSingleNode("ExtendedConfig")("EEO_CUSTOM_2_QUERY").InnerText
 
                 'REPLACE CUSTOM KEYS WITH ACTIVE DATA
-                EEO_CUSTOM_2_QUERY = EEO_CUSTOM_2_QUERY.Replace("[product_id]", txt_code.Text.Replace("'", "''"))
+                EEO_CUSTOM_2_QUERY = EEO_CUSTOM_2_QUERY.Replace("[product_id]", selected_stock(0)("item_id").ToString.Replace("'", "''"))
 
                 'READ CONDITION
                 If IsNothing(terminal_screen.ExtendedConfig.SelectSingleNode("ExtendedConfig")("EEO_CUSTOM_2_CONDITION")) = False Then

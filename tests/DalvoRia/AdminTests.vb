@@ -215,6 +215,9 @@ Public Class AdminTests
         d.btn_add_stock.PerformClick()
         Assert.Equal(16, CInt(Stored("stock", "item_id", "D1")("item_stock_level")))
         Assert.Equal(6, terminal_screen.label_buffer("D1"))
+        Enter(d, "txt_delivery_quantity_KeyPress", d.txt_delivery_quantity, "6")   ' again, with no new search
+        Assert.Contains("No stock item selected!", closer.Texts)
+        Assert.Equal(16, CInt(Stored("stock", "item_id", "D1")("item_stock_level")))
         d.Close()
         Assert.Equal("D1", admin.selected_stock(0)("item_id"))
         Assert.Equal("16", admin.txt_stock_level.Text)
