@@ -180,6 +180,7 @@ Public Class keypad
                 Dim index As Integer = txt_screen.Text.IndexOf(".")
                 If txt_screen.Text.Length - index > 3 Then
                     txt_screen.Text = txt_screen.Text.Remove(index + 3, txt_screen.Text.Length - index - 3)
+                    txt_screen.SelectionStart = txt_screen.Text.Length
                 End If
             End If
         End If
@@ -189,6 +190,7 @@ Public Class keypad
                 Dim index As Integer = txt_screen.Text.IndexOf(".")
                 If txt_screen.Text.Length - index > 4 Then
                     txt_screen.Text = txt_screen.Text.Remove(index + 4, txt_screen.Text.Length - index - 4)
+                    txt_screen.SelectionStart = txt_screen.Text.Length
                 End If
             End If
         End If
@@ -197,6 +199,7 @@ Public Class keypad
             ' accepts.
             If txt_screen.Text.StartsWith(".") Then
                 txt_screen.Text = "0" & txt_screen.Text
+                txt_screen.SelectionStart = txt_screen.Text.Length
             End If
         End If
     End Sub
@@ -237,6 +240,7 @@ Public Class keypad
                         If txt_screen.Text > terminal_screen.SelectedCheckoutRow("max_units_per_sale") Then
                             MsgBox("This item has a maximum sale quantity of " & terminal_screen.SelectedCheckoutRow("max_units_per_sale") & " units per sale!", MsgBoxStyle.Information)
                             terminal_screen.SelectedCheckoutRow("quantity") = terminal_screen.SelectedCheckoutRow("max_units_per_sale")
+                            txt_screen.Text = CStr(terminal_screen.SelectedCheckoutRow("max_units_per_sale"))
                         Else
                             terminal_screen.SelectedCheckoutRow("quantity") = txt_screen.Text
                         End If
