@@ -39,13 +39,13 @@ Public Class measures
 
         ' The tick follows the same rule as the price text: any value above -1, including 0,
         ' counts as enabled.
-        If admin_screen.selected_stock(0).Item("price_half") > -1 Then
+        If IsNumeric(admin_screen.selected_stock(0).Item("price_half")) AndAlso admin_screen.selected_stock(0).Item("price_half") > -1 Then
             check_half.Checked = True
         Else
             check_half.Checked = False
         End If
 
-        If admin_screen.selected_stock(0).Item("price_double") > -1 Then
+        If IsNumeric(admin_screen.selected_stock(0).Item("price_double")) AndAlso admin_screen.selected_stock(0).Item("price_double") > -1 Then
             check_double.Checked = True
         Else
             check_double.Checked = False
