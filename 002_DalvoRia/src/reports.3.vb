@@ -124,7 +124,7 @@ Partial Public Class reports
                                 ' Rounding applies only when box code, box quantity and full level
                                 ' are all set, where "-1" means unset.
                                 If Not ds.Tables("stock").Rows(i).Item("item_box_code") = "-1" And Not ds.Tables("stock").Rows(i).Item("item_box_quantity") = "-1" And Not ds.Tables("stock").Rows(i).Item("item_high_level") = "-1" Then
-                                    If required > 0 Then
+                                    If required > 0 And ds.Tables("stock").Rows(i).Item("item_box_quantity") > 0 Then
                                         ' Starts at one box and adds a box at a time until the
                                         ' required amount is covered. With a box of 6 and 15
                                         ' required, this gives 18.
