@@ -47,8 +47,8 @@ Partial Public Class reports
 
         ' The dates are formatted as yyyy/MM/dd so the #...# date literals in the query read the
         ' same whatever the regional settings are.
-        Dim start_time As String = till_date_from.Value.ToString("yyyy/MM/dd HH:mm:ss")
-        Dim finish_time As String = till_date_to.Value.ToString("yyyy/MM/dd HH:mm:ss")
+        Dim start_time As String = till_date_from.Value.ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture)
+        Dim finish_time As String = till_date_to.Value.ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture)
 
         Dim trans_sql As String = "SELECT * FROM transactions WHERE transaction_time BETWEEN #" & start_time & "# AND #" & finish_time & "#"
         Dim trans_cmd As New OleDbCommand()
@@ -80,7 +80,14 @@ Partial Public Class reports
         If ds.Tables.Contains("transactions") Then
             ds.Tables("transactions").Rows.Clear()
         End If
-        da_transactions.Fill(ds, "transactions")
+        Try
+            da_transactions.Fill(ds, "transactions")
+        Catch ex As OleDbException
+            Cursor.Current = Cursors.Default
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+            btn_till.Enabled = True
+            Exit Sub
+        End Try
 
         selected_transactions = ds.Tables("transactions").Select()
 
@@ -621,7 +628,7 @@ Partial Public Class reports
             End If
         End If
 
-        If ListView1.Items.Count > 1 Then
+        If ListView1.Items.Count > 2 Then
             btn_preview.Enabled = True : btn_print.Enabled = True : btn_print_receipt.Enabled = True : btn_export.Enabled = True
         Else
             btn_preview.Enabled = False : btn_print.Enabled = False : btn_export.Enabled = False
