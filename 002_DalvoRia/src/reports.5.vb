@@ -50,7 +50,7 @@ Partial Public Class reports
         ' 1500 = 0.5.
         Dim pscale As Single = pageWidth / (i_MinWidth + 10)
         If pscale > 1 Then pscale = 1
-        Dim Printimage As Image
+        Dim Printimage As Image = Nothing
         Dim start As Point
         Try
             ' The logo is right-aligned: pixel width / dpi * 100 converts it to hundredths of an
@@ -60,15 +60,19 @@ Partial Public Class reports
             start.X = e.PageSettings.Bounds.Right - Printimage.Width / Printimage.HorizontalResolution * 100 - rightMargin
             start.Y = topmargin
             e.Graphics.DrawImage(Printimage, start)
+            Printimage.Dispose()
         Catch
+            If Printimage IsNot Nothing Then Printimage.Dispose()
             MsgBox("An error occured whilst trying to access your business logo image file. Please ensure that this is set correctly in the system admin section.", MsgBoxStyle.Exclamation)
             Exit Sub
         End Try
         Dim sf As Font = New Font("Arial", 16, FontStyle.Bold, GraphicsUnit.Point)
         e.Graphics.DrawString(ds.Tables("settings").Rows(0).Item("business_name"), sf, Brushes.Black, leftMargin, topmargin)
+        sf.Dispose()
         sf = New Font("Arial", 12, FontStyle.Regular, GraphicsUnit.Point)
         e.Graphics.DrawString(ds.Tables("settings").Rows(0).Item("business_address"), sf, Brushes.Black, leftMargin, topmargin + 30)
         e.Graphics.DrawLine(Pens.Black, leftMargin, 140 + topmargin, e.PageBounds.Right - rightMargin, 140 + topmargin)
+        sf.Dispose()
         sf = New Font("Arial", 12, FontStyle.Bold, GraphicsUnit.Point)
 
         ' Titles are picked by tab position, so reordering tabs changes which title prints.
@@ -80,6 +84,7 @@ Partial Public Class reports
         If TabControl1.SelectedIndex = 5 Then e.Graphics.DrawString("Department Sales For Period " & dept_from.Value & " to " & dept_to.Value & " - Page " & page_count, sf, Brushes.Black, leftMargin, 150 + topmargin)
 
         Dim start2 As New Point(0 + leftMargin, 180 + topmargin)
+        sf.Dispose()
         sf = New Font("Arial", 8 * pscale, FontStyle.Bold, GraphicsUnit.Point)
         ' writing column headers
         For i = 0 To ListView1.Columns.Count - 1
@@ -96,6 +101,7 @@ Partial Public Class reports
                 End If
             End If
         Next i
+        sf.Dispose()
         sf = New Font("Arial", 8 * pscale, FontStyle.Regular, GraphicsUnit.Point)
         Dim drawFormat As New StringFormat()
         Dim thestartx As Integer
@@ -110,6 +116,7 @@ Partial Public Class reports
                 If start2.Y + 40 > e.PageBounds.Bottom - bottomMargin Then
                     e.HasMorePages = True
                     entry_index = i
+                    sf.Dispose()
                     Exit Sub
                 Else
                     e.HasMorePages = False
@@ -143,6 +150,7 @@ Partial Public Class reports
         If start2.Y + 40 > e.PageBounds.Height Then
             e.HasMorePages = True
             entry_index = ListView1.Items.Count
+            sf.Dispose()
             Exit Sub
         Else
             e.HasMorePages = False
@@ -150,6 +158,7 @@ Partial Public Class reports
             start2.X = 0 + leftMargin
             e.Graphics.DrawLine(Pens.Black, leftMargin, start2.Y, end_column_point, start2.Y)
             start2.Y = start2.Y + 5
+            sf.Dispose()
             sf = New Font("Arial", 8 * pscale, FontStyle.Bold, GraphicsUnit.Point)
             ' totals columns
             For x = 0 To ListView1.Items(ListView1.Items.Count - 1).SubItems.Count - 1
@@ -173,6 +182,7 @@ Partial Public Class reports
             ' count.
             preview.print_preview.Rows = page_count
         End If
+        sf.Dispose()
     End Sub
 
     Private Sub btn_exit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_exit.Click
