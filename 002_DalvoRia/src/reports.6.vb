@@ -53,9 +53,9 @@ Partial Public Class reports
         Dim stats_from_string As String
         ' The dates are inserted as # literals in year/month/day order. They include the time, so
         ' both ends of BETWEEN keep the picker's time of day.
-        stats_from_string = stats_from.Value.ToString("yyyy/MM/dd HH:mm:ss")
+        stats_from_string = stats_from.Value.ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture)
         Dim stats_to_string As String
-        stats_to_string = stats_to.Value.ToString("yyyy/MM/dd HH:mm:ss")
+        stats_to_string = stats_to.Value.ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture)
         If cb_stats_customer.SelectedIndex = 0 Then
             sql = ("SELECT * FROM transactions WHERE transaction_time BETWEEN #" & stats_from_string & "# AND #" & stats_to_string & "#")
         Else
@@ -135,6 +135,7 @@ Partial Public Class reports
                                 newrow("department") = "No Stock Record!"
                                 newrow("supplier") = "No Stock Record!"
                                 newrow("barcode") = "No Stock Record!"
+                                If CType(cb_department.SelectedItem, Department).ID = -1 And cb_supplier_stats.SelectedIndex = 0 Then ItemReport.Rows.Add(newrow)
                             End If
                         End If
                     End If
