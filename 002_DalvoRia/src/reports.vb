@@ -8,7 +8,7 @@ Partial Public Class reports
     Inherits System.Windows.Forms.Form
 
     'DLL FOR FORCED MOUSE CLICK
-    Declare Sub mouse_event Lib "user32" (ByVal dwFlags As Long, ByVal dX As Long, ByVal dY As Long, ByVal cButtons As Long, ByVal dwExtraInfo As Long)
+    Declare Sub mouse_event Lib "user32" (ByVal dwFlags As Integer, ByVal dX As Integer, ByVal dY As Integer, ByVal cButtons As Integer, ByVal dwExtraInfo As Integer)
 
     'DATABASE & DATASET
     Dim da_stock, da_settings, da_float, da_z, da_suppliers, da_transactions, da_accounts As OleDb.OleDbDataAdapter, da_departments, da_customers, da_smtp, da_z_image As OleDb.OleDbDataAdapter
