@@ -171,7 +171,7 @@ Partial Public Class terminal_screen
                 Dim operative_promo_group As Integer
                 ' Returned lines count under group + 100, so their carried multibuy counts never
                 ' mix with sales of the same group.
-                If lar("quantity") < 0 Then
+                If lar("quantity") < 0 And lar("promo_group") <> -1 Then
                     operative_promo_group = lar("promo_group") + 100
                 Else
                     operative_promo_group = lar("promo_group")
@@ -228,10 +228,10 @@ Partial Public Class terminal_screen
                                 If multibuys_total <> 0 Then
                                     lar("discount_text") = "Multi-buy (3 For 2)"
                                 End If
-                                If Math.Abs(lar("quantity")) + active_mm_promotions(operative_promo_group) Mod 3 = 0 Then
+                                If (lar("quantity") + active_mm_promotions(operative_promo_group)) Mod 3 = 0 Then
                                     active_mm_promotions.Remove(operative_promo_group)
                                 Else
-                                    active_mm_promotions(operative_promo_group) = (Math.Abs(lar("quantity")) + active_mm_promotions(operative_promo_group)) Mod 3
+                                    active_mm_promotions(operative_promo_group) = (lar("quantity") + active_mm_promotions(operative_promo_group)) Mod 3
                                 End If
                             Else
                                 active_mm_promotions(operative_promo_group) += lar("quantity")

@@ -194,6 +194,17 @@ Public Class TillTests
     End Sub
 
     <Fact>
+    Public Sub ThreeForTwo_ReturnsOfThreeUngroupedItems_NoFreeItem()
+        unlock()
+        For Each code In {"M1", "M2", "M3"}
+            add_item(code, "91" & code.Substring(1), 3D)("item_promo_type") = "Three For Two"   ' promo group -1
+        Next
+        fire("btn_return_Click") : fire("btn_return_Click")   ' Sale -> Single Return -> Multi Return
+        scan("911") : scan("912") : scan("913")
+        Assert.Equal(-9D, terminal_screen.trans_total)
+    End Sub
+
+    <Fact>
     Public Sub AgeCheck_Refused_NoLine_Accepted_AskedOnce()
         unlock()
         Dim item = add_item("C1", "7000", 5D)
