@@ -260,6 +260,7 @@ Partial Public Class terminal_screen
         Dim bytesFrom() As Byte
         Dim dataFromClient As String
 
+        Try
         serverSocket.Start()
 
         While (True)
@@ -317,6 +318,10 @@ Partial Public Class terminal_screen
             clientSocket.Close()
 
         End While
+        Finally
+            If clientSocket IsNot Nothing Then clientSocket.Close()
+            serverSocket.Stop()
+        End Try
 
     End Sub
 
