@@ -156,6 +156,7 @@ Partial Public Class terminal_screen
                 daEposDB = New OleDb.OleDbDataAdapter(EposCommand)
                 dtMirrorTerminals.Rows.Clear()
                 daEposDB.Fill(dtMirrorTerminals)
+                dtSatelliteStock.Rows.Clear()
                 SatelliteCommand = New SqlClient.SqlCommand("", SQLConn)
                 SatelliteCommand.CommandText = "SELECT * FROM Satellite" & SatelliteID & "Stock WHERE item_id IN (" & BindInList(SatelliteCommand, RecordIDs, "@RecordID") & ")"
                 daSatelliteDB = New SqlClient.SqlDataAdapter(SatelliteCommand)
@@ -419,7 +420,7 @@ Partial Public Class terminal_screen
                 SQLConn.Close()
 
                 '-- Create a bulk copy command.
-                Dim TableWriter As New SqlClient.SqlBulkCopy(strConn)
+                Using TableWriter As New SqlClient.SqlBulkCopy(strConn)
                 ' Each WriteToServer call may run for up to 600 seconds.
                 TableWriter.BulkCopyTimeout = 600
 
@@ -555,6 +556,7 @@ Partial Public Class terminal_screen
                 SQLConn.Open()
                 QueryString.ExecuteNonQuery()
                 SQLConn.Close()
+                End Using
             End If
         Catch exError As Exception
             ' Errors are written to the system log only. There is no retry, and any server flags

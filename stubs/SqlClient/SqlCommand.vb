@@ -119,6 +119,8 @@ Namespace Global.System.Data.SqlClient
 
     ''' <summary>Loads a table's rows into a server table, one INSERT per row in one transaction.</summary>
     Public Class SqlBulkCopy
+        Implements IDisposable
+
         Private conn As SqlConnection
 
         Public Property BulkCopyTimeout As Integer = 30
@@ -153,6 +155,10 @@ Namespace Global.System.Data.SqlClient
 
         Public Sub Close()
             conn.Close()
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Close()
         End Sub
     End Class
 
