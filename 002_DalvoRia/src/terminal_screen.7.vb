@@ -102,18 +102,14 @@ End Class
 
 Module test_module
 
-    Dim test_ms, test_sec, test_min As Integer
+    Dim test_start As DateTime
     Public Sub start_timing()
-        test_ms = Now.Millisecond
-        test_sec = Now.Second
-        test_min = Now.Minute
+        test_start = Now
     End Sub
 
     Public Function report_time() As String
         Dim ms_total As Integer
-        ms_total = Now.Millisecond - test_ms
-        ms_total += (Now.Second - test_sec) * 1000
-        ms_total += (Now.Minute - test_min) * 60000
+        ms_total = CInt((Now - test_start).TotalMilliseconds)
         Return ms_total & " mS."
     End Function
 
