@@ -18,7 +18,7 @@ Public Class Form1
 
             ' Every branch below ends the program, so the body runs at most once, after a
             ' one-second pause.
-            Do While Process.GetProcessesByName("updater.exe").Length = 0
+            Do While Process.GetProcessesByName("Updater").Length = 0
 
                 '--wait 1 second and check again
                 System.Threading.Thread.Sleep(1000)
