@@ -103,13 +103,13 @@ Public Class Form1
             txt_beta_rev.Text = ds.Tables("updates").Rows(0)("epos_beta_rev")
 
             'compare versions
-            If txt_current_epos.Text < txt_latest_epos.Text Then
+            If VersionLess(txt_current_epos.Text, txt_latest_epos.Text) Then
                 txt_latest_epos.BackColor = Color.LightGreen
                 If ds.Tables("updates").Rows(0)("download_status") = 1 Then btn_update_final.Enabled = True
                 btn_update_beta.Enabled = False
             End If
 
-            If txt_current_updater.Text < txt_latest_updater.Text Then
+            If VersionLess(txt_current_updater.Text, txt_latest_updater.Text) Then
                 txt_latest_updater.BackColor = Color.LightGreen
                 If ds.Tables("updates").Rows(0)("download_status") = 1 Then btn_update_final.Enabled = True
                 btn_update_beta.Enabled = False
@@ -224,6 +224,7 @@ Public Class Form1
             Else
                 result = False
             End If
+            update_stream.Close()
             If Not result Then
                 UpdateWorker.ReportProgress(1, ControlChars.NewLine & "Verify fail!  Please try later")
                 Me.fail()
@@ -334,9 +335,9 @@ Public Class Form1
         Try
             'add(replace) regkey
             If beta = True Then
-                start_form.key.SetValue("epos_version", txt_main_beta.Text)
+                start_form.key.SetValue("epos_version", CStr(ds.Tables("updates").Rows(0)("epos_beta_version")))
             Else
-                start_form.key.SetValue("epos_version", txt_latest_epos.Text)
+                start_form.key.SetValue("epos_version", CStr(ds.Tables("updates").Rows(0)("epos_version")))
             End If
         Catch ex As Exception
             UpdateWorker.ReportProgress(1, ControlChars.NewLine & "Update registry failed!")
@@ -373,7 +374,7 @@ Public Class Form1
         sql = "SELECT * FROM version_info"
         Dim da_ver_info As New OleDbDataAdapter(sql, aconnection)
         da_ver_info.Fill(ds, "version_info")
-        If db_version >= "1.2.0.6" Then
+        If Not VersionLess(db_version, "1.2.0.6") Then
             If Not ds.Tables("version_info").Rows(0)("installed_patches").ToString.Contains("x2x") Then
                 'SYSTEM PATCH x2x CHECK
                 MsgBox("This updated version of DalvoRia requires a system patch to operate correctly.  Press 'ok' to continue...", MsgBoxStyle.Information)
@@ -459,7 +460,7 @@ Public Class Form1
                         'copy the registration key information from the old CU sub-keys to the new LM keys (That were created earlier)
                         Dim new_key As Microsoft.Win32.RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\CaldeRa Applications\DalvoRia", True)
                         Dim old_key As Microsoft.Win32.RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\CaldeRa\DalvoRia")
-                        new_key.SetValue("key", old_key.GetValue("key"))
+                        If old_key IsNot Nothing Then new_key.SetValue("key", old_key.GetValue("key"))
 
                         'Remove the legacy key and sub-key information from the Current User hive and leave the newly seeded sub-key in the LM area to allow this version to search for settings after program execution.
                         Registry.CurrentUser.DeleteSubKey("Software\CaldeRa\DalvoRia", False)
@@ -549,6 +550,7 @@ Public Class Form1
             Me.binwriter.Close()
 
         Catch ex As Exception
+            If Me.binwriter IsNot Nothing Then Me.binwriter.Close()
             UpdateWorker.ReportProgress(1, " Failed!" + ControlChars.NewLine + ControlChars.NewLine + ex.Message)
             fail()
             Exit Sub
@@ -565,16 +567,18 @@ Public Class Form1
     End Sub
 
     Private Sub UpdateWorker_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles UpdateWorker.DoWork
+        Me.stop_now = False
         ' -- updater --
         'if latest version of updater > current updater version then update
-        If ds.Tables("updates").Rows(0)("updater_version") > start_form.version Then updater_update()
+        If VersionLess(start_form.version, CStr(ds.Tables("updates").Rows(0)("updater_version"))) Then updater_update()
 
         'If the stop_now flag is set skip additional operations in this routine otherwise continue with the rest of the routine
         If Me.stop_now = True Then Exit Sub
 
         ' -- epos --
-        If ds.Tables("updates").Rows(0)("epos_version") > Me.txt_current_epos.Text Or beta = True Then
+        If VersionLess(Me.txt_current_epos.Text, CStr(ds.Tables("updates").Rows(0)("epos_version"))) Or beta = True Then
             epos_update()
+            If Me.stop_now = True Then Exit Sub
             UpdateServiceBinaries()
             CheckPatchRequirements()
         End If
@@ -607,15 +611,28 @@ Public Class Form1
     Private Function CalculateProgressBar() As Integer
         Dim pb_val As Integer = 0
 
-        If ds.Tables("updates").Rows(0)("updater_version") > start_form.version Then
+        If VersionLess(start_form.version, CStr(ds.Tables("updates").Rows(0)("updater_version"))) Then
             pb_val += 1
         End If
 
-        If ds.Tables("updates").Rows(0)("epos_version") > Me.txt_current_epos.Text Or beta = True Then
+        If VersionLess(Me.txt_current_epos.Text, CStr(ds.Tables("updates").Rows(0)("epos_version"))) Or beta = True Then
             pb_val += 1 + 5 'task dep.
         End If
 
         Return pb_val
+    End Function
+
+    Private Function VersionLess(ByVal a As String, ByVal b As String) As Boolean
+        Dim pa() As String = ("" & a).Split("."c)
+        Dim pb() As String = ("" & b).Split("."c)
+        For n As Integer = 0 To Math.Max(pa.Length, pb.Length) - 1
+            Dim va As Integer = 0
+            Dim vb As Integer = 0
+            If n < pa.Length Then Integer.TryParse(pa(n), va)
+            If n < pb.Length Then Integer.TryParse(pb(n), vb)
+            If va <> vb Then Return va < vb
+        Next
+        Return False
     End Function
 
     Private Function ConnectTunnel() As Boolean

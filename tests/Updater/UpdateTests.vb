@@ -48,14 +48,14 @@ Public Class UpdateTests
     <Fact>
     Public Sub Check_shows_versions_and_offers_newer_release()
         Using inst As New InstallFolder, closer As New MsgBoxCloser
-            Registry.LocalMachine.OpenSubKey(InstallFolder.KeyName, True).SetValue("epos_version", "1.3.0.3")
-            Publish("1.3.0.4", "1.3.0.3")
+            Registry.LocalMachine.OpenSubKey(InstallFolder.KeyName, True).SetValue("epos_version", "1.3.0.9")
+            Publish("1.3.0.10", "1.3.0.3")
             Started()
             Dim f = NewForm1()
             Check(f)
             Assert.Equal("Connected", Ctl(f, "lab_connection").Text)
-            Assert.Equal("1.3.0.3", Ctl(f, "txt_current_epos").Text)
-            Assert.Equal("1.3.0.4", Ctl(f, "txt_latest_epos").Text)
+            Assert.Equal("1.3.0.9", Ctl(f, "txt_current_epos").Text)
+            Assert.Equal("1.3.0.10", Ctl(f, "txt_latest_epos").Text)
             Assert.Equal("1.4.0.0", Ctl(f, "txt_main_beta").Text)
             Assert.True(Ctl(f, "btn_update_final").Enabled)
             Assert.False(Ctl(f, "btn_update_beta").Enabled)
