@@ -259,6 +259,7 @@ over:
         Catch
 
             MsgBox("An error occurred whilst trying to locate your database files!" & vbCrLf & vbCrLf & "Please ensure these are loaded correctly.", MsgBoxStyle.Information)
+            Exit Sub
 
         End Try
 
@@ -355,6 +356,7 @@ over:
 
         Catch ex As Exception
 
+            con.Close()
             MsgBox("An error occured accessing the database!" & vbCrLf & vbCrLf & ex.Message)
 
         End Try
@@ -380,6 +382,7 @@ over:
 
         Catch ex As Exception
 
+            con.Close()
             MsgBox("An error occured accessing the database!" & vbCrLf & vbCrLf & ex.Message)
 
         End Try
@@ -1157,6 +1160,10 @@ over:
 
         EnableAll()
 
+        If e.Error IsNot Nothing Then
+            MsgBox("An error occurred during the stock import function!" & vbCrLf & vbCrLf & e.Error.Message, MsgBoxStyle.Exclamation, "CSV Stock Import")
+        End If
+
     End Sub
 
     Private Sub ExportWorker_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles ExportWorker.DoWork
@@ -1301,6 +1308,10 @@ over:
     Private Sub ExportWorker_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles ExportWorker.RunWorkerCompleted
 
         EnableAll()
+
+        If e.Error IsNot Nothing Then
+            MsgBox("An error occurred during the CSV file creation!" & vbCrLf & vbCrLf & e.Error.Message, MsgBoxStyle.Exclamation, "CSV Stock Export")
+        End If
 
     End Sub
 
@@ -1463,14 +1474,19 @@ jump:
             MsgBox("The following error occured during the account number update.  The account number change will be rolled back." & vbCrLf & vbCrLf & ex.Message, MsgBoxStyle.Exclamation)
 
             'Now we roll back the customer record
-            cmd = New OleDbCommand("UPDATE customers SET customer_acc_number = ? WHERE customer_acc_number = ?", con)
-            ' The same statement with the parameter order swapped sets the customer record back
-            ' from the new number to the old one.
-            cmd.Parameters.AddWithValue("@old_acc", CDbl(lv_accounts.SelectedItems(0).Text))
-            cmd.Parameters.AddWithValue("@new_acc", CDbl(txt_new_account.Text))
-            con.Open()
-            cmd.ExecuteNonQuery()
-            con.Close()
+            Try
+                cmd = New OleDbCommand("UPDATE customers SET customer_acc_number = ? WHERE customer_acc_number = ?", con)
+                ' The same statement with the parameter order swapped sets the customer record back
+                ' from the new number to the old one.
+                cmd.Parameters.AddWithValue("@old_acc", CDbl(lv_accounts.SelectedItems(0).Text))
+                cmd.Parameters.AddWithValue("@new_acc", CDbl(txt_new_account.Text))
+                con.Open()
+                cmd.ExecuteNonQuery()
+                con.Close()
+            Catch ex2 As Exception
+                con.Close()
+                MsgBox("The account number change could not be rolled back.  Please check the customer and account records." & vbCrLf & vbCrLf & ex2.Message, MsgBoxStyle.Exclamation)
+            End Try
 
             pb_accounts.Value = 0
             lab_status_accounts.Text = "Update failed!"
