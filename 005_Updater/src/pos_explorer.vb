@@ -237,7 +237,8 @@ Public Class pos_explorer
     End Sub
 
     Private Sub btn_test_selected_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_test_selected.Click
-        ' RunWorkerAsync throws InvalidOperationException if a test is still running.
+        ' A click while a test is still running is ignored.
+        If TestWorker.IsBusy Then Exit Sub
         TestWorker.RunWorkerAsync()
     End Sub
 
