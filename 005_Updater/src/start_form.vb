@@ -69,7 +69,11 @@ Public Class start_form
         ' check for existing shortcut before renaming to admin utility
         If Exists(GetFolderPath(SpecialFolder.StartMenu).ToString & "\Programs\DalvoRia\Online Updater.lnk") Then
             ' File.Move throws if the new shortcut name already exists.
-            File.Move(GetFolderPath(SpecialFolder.StartMenu).ToString & "\Programs\DalvoRia\Online Updater.lnk", GetFolderPath(SpecialFolder.StartMenu).ToString & "\Programs\DalvoRia\DalvoRia Admin Utility.lnk")
+            If Exists(GetFolderPath(SpecialFolder.StartMenu).ToString & "\Programs\DalvoRia\DalvoRia Admin Utility.lnk") Then
+                File.Delete(GetFolderPath(SpecialFolder.StartMenu).ToString & "\Programs\DalvoRia\Online Updater.lnk")
+            Else
+                File.Move(GetFolderPath(SpecialFolder.StartMenu).ToString & "\Programs\DalvoRia\Online Updater.lnk", GetFolderPath(SpecialFolder.StartMenu).ToString & "\Programs\DalvoRia\DalvoRia Admin Utility.lnk")
+            End If
         End If
 
     End Sub
