@@ -72,6 +72,7 @@ Public Class support_utils
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
             lab_sending.Visible = False
+            btn_send.Enabled = True
         End Try
 
     End Sub
@@ -94,9 +95,10 @@ Public Class support_utils
             'downloads successful
             Try
                 'save binary file to program directory
-                Dim ToSave As New BinaryWriter(File.Open(start_form.prog_path & "\RemoteSupport.exe", FileMode.Create))
-                ToSave.Write(updates_table.Rows(0).Item("remote_support_bin"))
-                ToSave.Close()
+                Using ToSave As New BinaryWriter(File.Open(start_form.prog_path & "\RemoteSupport.exe", FileMode.Create))
+                    ToSave.Write(updates_table.Rows(0).Item("remote_support_bin"))
+                    ToSave.Close()
+                End Using
 
             Catch ex As Exception
                 txt_remote_status.Text = "Failed to save support files!"
@@ -204,6 +206,7 @@ Public Class support_utils
             Return True
 
         Catch ex As Exception
+            CloseTunnel()
             txt_remote_status.Text = "Failed to download!"
             Return False
         End Try
