@@ -63,7 +63,7 @@ Public Class MsgBoxCloser
     End Sub
 End Class
 
-' A temporary install folder laid out as PLAN.md says (Database\DB_BLANK, Logs, Working, Updates,
+' A temporary install folder laid out as an install is (Database\DB_BLANK, Logs, Working, Updates,
 ' Old, CSV), named by the registry value "path" (with a trailing separator) under the suite's key.
 ' The registry is Mono's file registry in MONO_REGISTRY_PATH, which tests/run.sh sets per run.
 Public Class InstallFolder

@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports DalvoRia
 
-' The admin area (issue 8): stock editor, extended data, key layout, delivery, purchase orders,
+' The admin area: stock editor, extended data, key layout, delivery, purchase orders,
 ' customer accounts, custom fields and settings pages, each through its form's own handlers, on
 ' blank databases in a temporary install folder.
 Public Class AdminTests

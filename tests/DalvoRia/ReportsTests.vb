@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports DalvoRia
 
-' The reports screen (issue 9): each report run through its button on a known set of sales and
+' The reports screen: each report run through its button on a known set of sales and
 ' stock, in a temporary install folder with the blank databases migrated by db_sync.
 Public Class ReportsTests
     Implements IDisposable

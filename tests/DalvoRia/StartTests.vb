@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports DalvoRia
 
-' The till's start (issue 5): Load on a fresh install folder, the licence gate, the terminal modes
+' The till's start: Load on a fresh install folder, the licence gate, the terminal modes
 ' and a device fault. Each start is the program's own: the default instance, Load run by Show;
 ' the registration popup is answered with Cancel.
 Public Class StartTests

@@ -4,7 +4,7 @@ Imports System.Runtime.CompilerServices
 Imports DalvoRia
 
 ' Stock sync with the two web shop databases on the local MariaDB (stubs/webshop), the server
-' till's TCP 7878 service, and the head-office pass against the SqlClient stand-in (issue 10).
+' till's TCP 7878 service, and the head-office pass against the SqlClient stand-in.
 Public Class SyncTests
     Implements IDisposable
 

@@ -1,8 +1,8 @@
 Imports System.Reflection
 Imports DalvoRia
 
-' The payment screen, its receipts, the chip & PIN stand-in, the settings forms and the Z report
-' (issue 7). The till is started on a fresh install folder behind the licence gate (its popup
+' The payment screen, its receipts, the chip & PIN stand-in, the settings forms and the Z report.
+' The till is started on a fresh install folder behind the licence gate (its popup
 ' cancelled); items are scanned into the till and the payment screen is worked by its own buttons.
 Public Class TenderTests
     Implements IDisposable
@@ -203,7 +203,7 @@ Public Class TenderTests
 
     ' The form is designed for the font "Microsoft Sans Serif" at 6x13 and held at its MaximumSize
     ' (by the window manager; Xvfb alone does not hold it): with a larger font the controls grow and
-    ' the right-hand ones fall outside the client area it is held to (issue 19).
+    ' the right-hand ones fall outside the client area it is held to.
     <Fact>
     Public Sub Change_box_and_keypad_OK_and_CLR_lie_inside_the_payment_screen()
         sell("1010")

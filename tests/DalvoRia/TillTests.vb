@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports DalvoRia
 
-' The till's sale jobs (issue 6), through the handlers of the running till (the default instance,
+' The till's sale jobs, through the handlers of the running till (the default instance,
 ' started as StartTests does). The licence stays unset by the start; a test that sells sets the
 ' licence result itself (checks1..4) and, with login off, enables the input as Load's gate would.
 Public Class TillTests
