@@ -398,7 +398,7 @@ Partial Public Class MultiTender
             If account_selected = True Then
                 ' The command builder lets da_accounts produce the INSERT that Update needs for
                 ' the new row.
-                Dim ds1 As System.Data.OleDb.OleDbCommandBuilder = New System.Data.OleDb.OleDbCommandBuilder(da_accounts)
+                Dim cb As System.Data.OleDb.OleDbCommandBuilder = New System.Data.OleDb.OleDbCommandBuilder(da_accounts)
                 Dim dr1 As DataRow
                 dr1 = ds.Tables("accounts").NewRow
                 dr1.Item("customer_acc_number") = selected_account.Item("customer_acc_number")

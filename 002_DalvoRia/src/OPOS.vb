@@ -74,8 +74,8 @@ Module OPOS
                 SplashScreen1.lab_action.Text = "Starting OPOS Cash Drawer..."
                 Try
                     If terminal_screen.ds.Tables("settings").Rows(0)("opos_drawer_id") = "-1" Then
-                        Dim printer_device As Microsoft.PointOfService.DeviceInfo = pos_explorer.GetDevice("CashDrawer") 'default device of this type
-                        opos_drawer = pos_explorer.CreateInstance(printer_device)
+                        Dim drawer_device As Microsoft.PointOfService.DeviceInfo = pos_explorer.GetDevice("CashDrawer") 'default device of this type
+                        opos_drawer = pos_explorer.CreateInstance(drawer_device)
                     Else
                         For Each DeviceInfo As Microsoft.PointOfService.DeviceInfo In pos_explorer.GetDevices()
                             If DeviceInfo.Type = "CashDrawer" Then
@@ -109,8 +109,8 @@ Module OPOS
             SplashScreen1.lab_action.Text = "Starting OPOS Customer Display..."
             Try
                 If terminal_screen.ds.Tables("settings").Rows(0)("opos_display_id") = "-1" Then
-                    Dim printer_device As Microsoft.PointOfService.DeviceInfo = pos_explorer.GetDevice("LineDisplay") 'default device of this type
-                    opos_display = pos_explorer.CreateInstance(printer_device)
+                    Dim display_device As Microsoft.PointOfService.DeviceInfo = pos_explorer.GetDevice("LineDisplay") 'default device of this type
+                    opos_display = pos_explorer.CreateInstance(display_device)
                 Else
                     For Each DeviceInfo As Microsoft.PointOfService.DeviceInfo In pos_explorer.GetDevices()
                         If DeviceInfo.Type = "LineDisplay" Then

@@ -386,7 +386,7 @@ Partial Public Class reports
                             End If
                         Case "Pay Method"
                             Dim split_paytypes() As String = Split(selected_transactions(i).Item("transaction_payment_type"), ",")
-                            Dim single_pytp As String = ""
+                            Dim pay_methods As String = ""
 
                             For Each sg As String In split_paytypes
                                 ' Change entries are dropped from the method list. An entry
@@ -394,18 +394,18 @@ Partial Public Class reports
                                 ' "Cash=20,Change=5" shows "Cash".
                                 If sg.Contains("Change") = False Then
                                     If sg.IndexOf("=") > -1 Then
-                                        single_pytp = single_pytp & sg.Substring(0, sg.IndexOf("=")) & ", "
+                                        pay_methods = pay_methods & sg.Substring(0, sg.IndexOf("=")) & ", "
                                     Else
-                                        single_pytp = sg
+                                        pay_methods = sg
                                     End If
                                 End If
                             Next
 
                             ' The trims strip the trailing ", " left after the last method.
-                            single_pytp = single_pytp.Trim(" ")
-                            single_pytp = single_pytp.Trim(",")
+                            pay_methods = pay_methods.Trim(" ")
+                            pay_methods = pay_methods.Trim(",")
 
-                            value = single_pytp
+                            value = pay_methods
 
                         ' A user of "-1" means no user recorded.
                         Case "User Name" : If selected_transactions(i).Item("transaction_user") = "-1" Then value = "" Else value = selected_transactions(i).Item("transaction_user")

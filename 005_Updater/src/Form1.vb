@@ -214,11 +214,11 @@ Public Class Form1
             da_updates.Fill(ds, "updates")
 
             Dim result As Boolean = True
-            Dim excel_bin_data As Byte() = ds.Tables("updates").Rows(0)("updater_bin")
+            Dim server_bin_data As Byte() = ds.Tables("updates").Rows(0)("updater_bin")
             Dim update_stream As FileStream = New FileStream(start_form.prog_path & "\Updates\Updater.exe", FileMode.Open)
-            If update_stream.Length = excel_bin_data.Length Then
-                For i = 0 To excel_bin_data.Length - 1
-                    If update_stream.ReadByte <> excel_bin_data(i) Then _
+            If update_stream.Length = server_bin_data.Length Then
+                For i = 0 To server_bin_data.Length - 1
+                    If update_stream.ReadByte <> server_bin_data(i) Then _
                     result = False
                 Next
             Else
@@ -306,16 +306,16 @@ Public Class Form1
             da_updates.Fill(ds, "updates")
 
             Dim result As Boolean = True
-            Dim excel_bin_data As Byte() = ds.Tables("updates").Rows(0)(colname)
-            Dim excel_stream As FileStream = New FileStream(start_form.prog_path & "\DalvoRia.exe", FileMode.Open)
-            If excel_stream.Length = excel_bin_data.Length Then
-                For i = 0 To excel_bin_data.Length - 1
-                    If excel_stream.ReadByte <> excel_bin_data(i) Then result = False
+            Dim server_bin_data As Byte() = ds.Tables("updates").Rows(0)(colname)
+            Dim program_stream As FileStream = New FileStream(start_form.prog_path & "\DalvoRia.exe", FileMode.Open)
+            If program_stream.Length = server_bin_data.Length Then
+                For i = 0 To server_bin_data.Length - 1
+                    If program_stream.ReadByte <> server_bin_data(i) Then result = False
                 Next
             Else
                 result = False
             End If
-            excel_stream.Close()
+            program_stream.Close()
             If Not result Then
                 UpdateWorker.ReportProgress(1, ControlChars.NewLine & "Verify fail!  Please try later")
                 Me.restore_epos()
