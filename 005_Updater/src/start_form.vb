@@ -68,7 +68,7 @@ Public Class start_form
 
         ' check for existing shortcut before renaming to admin utility
         If Exists(GetFolderPath(SpecialFolder.StartMenu).ToString & "\Programs\DalvoRia\Online Updater.lnk") Then
-            ' File.Move throws if the new shortcut name already exists.
+            ' File.Move throws if the new shortcut name already exists, so the old one is then only deleted.
             If Exists(GetFolderPath(SpecialFolder.StartMenu).ToString & "\Programs\DalvoRia\DalvoRia Admin Utility.lnk") Then
                 File.Delete(GetFolderPath(SpecialFolder.StartMenu).ToString & "\Programs\DalvoRia\Online Updater.lnk")
             Else
