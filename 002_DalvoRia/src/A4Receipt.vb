@@ -725,9 +725,6 @@ Public Class A4Receipt
 
             End If
 
-            Customer_receipt.Close()
-            Merchant_receipt.Close()
-
         Catch ex As Exception
             MsgBox("An error occurred during printing of the credit card receipt!" & vbCr & vbCr & ex.Message, MsgBoxStyle.Exclamation)
         Finally

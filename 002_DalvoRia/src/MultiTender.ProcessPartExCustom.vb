@@ -230,7 +230,6 @@ Partial Public Class MultiTender
         Dim cmd As New OleDbCommand(sql, con)
         cmd.Parameters.Add("@float_value", OleDbType.Currency).Value = new_cash
         cmd.ExecuteNonQuery()
-        con.Close()
       End Using
 
       terminal_screen.WriteSysLog("<PS> Begin UpdateFloat (" & Value & " >> " & new_cash & ")")

@@ -97,7 +97,6 @@ Public Class support_utils
                 'save binary file to program directory
                 Using ToSave As New BinaryWriter(File.Open(start_form.prog_path & "\RemoteSupport.exe", FileMode.Create))
                     ToSave.Write(updates_table.Rows(0).Item("remote_support_bin"))
-                    ToSave.Close()
                 End Using
 
             Catch ex As Exception
