@@ -121,7 +121,8 @@ Public Class custom
             Else
                 MsgBox("Error finding custom data for this transaction!", MsgBoxStyle.Exclamation)
                 Me.Close()
-                Me.Dispose()
+                ' Disposed once Load has returned: ShowDialog still uses the form after Load.
+                Me.BeginInvoke(New MethodInvoker(AddressOf Me.Dispose))
             End If
         Else
             txt_1.Text = terminal_screen.CustomText1
@@ -148,8 +149,9 @@ Public Class custom
 
             Catch ex As Exception
                 MsgBox("Error during saving custom transaction information!" & vbCrLf & vbCrLf & ex.Message, MsgBoxStyle.Exclamation)
+                Exit Sub
             End Try
-            ' This refreshes the reports view whether or not the update succeeded.
+            ' Only a saved update refreshes the reports view; after an error the form stays open.
             reports.btn_till.PerformClick()
 
         Else

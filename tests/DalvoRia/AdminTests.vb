@@ -569,6 +569,24 @@ Public Class AdminTests
         detail.btn_custom.PerformClick()
         RemoveHandler Application.Idle, h
         Assert.Equal("12", Till.Scalar("E", "SELECT transaction_custom_1 FROM transactions WHERE transaction_id = ?", id))
+        ' The sale deleted while the form is open: the save fails and the form stays open; opened
+        ' again, the form finds no sale, says so and closes.
+        Dim left_open As Boolean
+        h = AnsweringOnce(Of custom)(Sub(f)
+                                         Till.Sql("E", "DELETE FROM transactions WHERE transaction_id = ?", id)
+                                         closer.Texts.Clear()
+                                         f.txt_1.Text = "13"
+                                         f.btn_save.PerformClick()
+                                         left_open = Not f.IsDisposed
+                                         If left_open Then f.btn_exit.PerformClick()
+                                     End Sub)
+        detail.btn_custom.PerformClick()
+        RemoveHandler Application.Idle, h
+        Assert.True(left_open)
+        Assert.Equal({"Error during saving custom transaction information!"}, closer.Texts.Select(Function(t) t.Split(ControlChars.Cr)(0)))
+        detail.btn_custom.PerformClick()
+        Assert.Contains("Error finding custom data for this transaction!", closer.Texts)
+        Assert.True(TakesInput(detail))
         detail.Close()
         Global.DalvoRia.My.MyProject.Forms.reports.Dispose()
     End Sub
