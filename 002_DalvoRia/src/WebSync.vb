@@ -437,6 +437,7 @@ Public Class WebSync
         Dim WriteBuffer As Byte() = System.Text.ASCIIEncoding.ASCII.GetBytes(sync_string)
         Dim Stream As NetworkStream = Client.GetStream
         Stream.Write(WriteBuffer, 0, WriteBuffer.Length)
+        Client.Client.Shutdown(SocketShutdown.Send)   ' marks the end of the request for the server
 
         'Get response from webserver terminal
         x = 0

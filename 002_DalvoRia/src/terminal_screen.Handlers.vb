@@ -271,7 +271,15 @@ Partial Public Class terminal_screen
             EEOnlineWorker.ReportProgress(0, "WORKING")
 
             Dim networkStream As NetworkStream = clientSocket.GetStream()
-            networkStream.Read(bytesFrom, 0, CInt(bytesFrom.Length))
+            ' The client shuts down its sending side after the request, so the whole request is
+            ' read, however long it is and in however many segments it comes.
+            Dim request As New MemoryStream
+            Dim count As Integer = networkStream.Read(bytesFrom, 0, CInt(bytesFrom.Length))
+            While count > 0
+                request.Write(bytesFrom, 0, count)
+                count = networkStream.Read(bytesFrom, 0, CInt(bytesFrom.Length))
+            End While
+            bytesFrom = request.ToArray()
 
             dataFromClient = Nothing
             For Each i As Byte In bytesFrom

@@ -144,6 +144,9 @@ Public Class SyncTests
         Dim client As New WebSync
         Assert.True(client.SendNetSync("WEB_MASTER|A1"), client.ErrorText)
         Assert.Equal(2D, Level("A1"))
+        Dim ids As String = String.Join(",", Enumerable.Range(1, 250).Select(Function(n) "Z" & n.ToString("000")))
+        Assert.True(client.SendNetSync("WEB_MASTER|" & ids & ",C3"), client.ErrorText)   ' C3 lies past the first 1025 bytes
+        Assert.Equal(9D, Level("C3"))
         Assert.False(client.SendNetSync("NONSENSE|A1"))
         Assert.Equal("Incorrect EEOnline request string sent!", client.ErrorText)
     End Sub
