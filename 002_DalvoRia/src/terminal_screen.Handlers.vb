@@ -274,11 +274,7 @@ Partial Public Class terminal_screen
             ' The client shuts down its sending side after the request, so the whole request is
             ' read, however long it is and in however many segments it comes.
             Dim request As New MemoryStream
-            Dim count As Integer = networkStream.Read(bytesFrom, 0, CInt(bytesFrom.Length))
-            While count > 0
-                request.Write(bytesFrom, 0, count)
-                count = networkStream.Read(bytesFrom, 0, CInt(bytesFrom.Length))
-            End While
+            networkStream.CopyTo(request)
             bytesFrom = request.ToArray()
 
             dataFromClient = Nothing
